@@ -468,7 +468,7 @@ NextKojiParam:
     ''' </summary>
     Private Sub Option2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option2.CheckedChanged
 
-        If CType(eventSender, System.Windows.Forms.CheckBox).Checked Then
+        If CType(eventSender, System.Windows.Forms.RadioButton).Checked Then
 
             filWrite.Pattern = "*.dsj"
             pbInfo.Enabled = False

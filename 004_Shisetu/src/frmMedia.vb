@@ -17,7 +17,7 @@ Friend Class frmMedia
 		
 		isOldDir = tbDir.Text
 		
-		isInfRoot = Left(gsSelPath, InStrRev(gsSelPath, "\") - 1)
+		isInfRoot = Strings.Left(gsSelPath, InStrRev(gsSelPath, "\") - 1)
 		
 		Call TitleBer(Me, False)
 		

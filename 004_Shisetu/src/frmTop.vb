@@ -1,0 +1,66 @@
+Option Strict Off
+Option Explicit On
+''' <summary>
+''' Top window of the system. frmMain lists the 工事 and stays open beside it; the other screens
+''' work on the 工事 selected (or checked) there. Closing this window ends the program.
+''' </summary>
+Friend Class frmTop
+    Inherits System.Windows.Forms.Form
+
+    Private Sub frmTop_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        Call TitleBer(Me, True)
+        lblTitle.Text = gstrSystemTitle
+        Call pSetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' The screens for one 工事 need a selected row in frmMain, those for several 工事 a checked
+    ''' one; the ledger needs [Mode] 道路台帳機能.
+    ''' </summary>
+    Public Sub pSetButtons()
+        Dim bKoji As Boolean = ConvStr(gsKojiArray(1)) <> ""
+
+        lblKoji.Text = If(bKoji, "工事：" & gsKojiArray(0), "")
+        cbDaichou.Enabled = bKoji And gblnDaichouFlg
+        cbTyouyou1.Enabled = bKoji
+        cbDataCheck.Enabled = bKoji
+        cbIchiSet.Enabled = bKoji
+        cbTyouyou2.Enabled = giChkCnt > 0
+        cbDataOut.Enabled = giChkCnt > 0
+    End Sub
+
+    Private Sub cbKouji_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbKouji.Click
+        frmMain.Show()
+        frmMain.Activate()
+    End Sub
+
+    Private Sub cbDaichou_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDaichou.Click
+        frmShisetuSelect2.ShowDialog()
+    End Sub
+
+    Private Sub cbTyouyou1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTyouyou1.Click
+        frmTyouyou1.ShowDialog()
+    End Sub
+
+    Private Sub cbTyouyou2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTyouyou2.Click
+        frmTyouyou2.ShowDialog()
+    End Sub
+
+    ' The data check and the delivery output disable frmMain while they run, so they are shown
+    ' modeless like frmMain.
+    Private Sub cbDataCheck_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDataCheck.Click
+        frmDataCheckDisp.Show()
+    End Sub
+
+    Private Sub cbIchiSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbIchiSet.Click
+        frmIchiSet.ShowDialog()
+    End Sub
+
+    Private Sub cbDataOut_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDataOut.Click
+        frmDataOut.Show()
+    End Sub
+
+    Private Sub cbEnd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbEnd.Click
+        Me.Close()
+    End Sub
+End Class
