@@ -1,0 +1,69 @@
+' Stand-in for Excel's Application and Workbooks objects (Microsoft.Office.Interop.Excel): there is no
+' Excel here, so the workbooks are read and written as files through NPOI (see Workbook.vb).
+
+Namespace Microsoft.Office.Interop.Excel
+
+    Public Class Application
+        Private ReadOnly mWorkbooks As Workbooks
+
+        Public Sub New()
+            mWorkbooks = New Workbooks(Me)
+        End Sub
+
+        ' Window and prompt switches: nothing is shown or asked, so they are only kept.
+        Public Property Visible As Boolean
+        Public Property DisplayAlerts As Boolean = True
+        Public Property ScreenUpdating As Boolean = True
+        Public Property EnableEvents As Boolean = True
+        Public Property WindowState As XlWindowState = XlWindowState.xlNormal
+
+        ''' <summary>A numeric version string, as the callers convert it to a number.</summary>
+        Public ReadOnly Property Version As String
+            Get
+                Return "16.0"
+            End Get
+        End Property
+
+        Public ReadOnly Property Workbooks As Workbooks
+            Get
+                Return mWorkbooks
+            End Get
+        End Property
+
+        Public ReadOnly Property Application As Application
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public ReadOnly Property Parent As Object
+            Get
+                Return Me
+            End Get
+        End Property
+
+        ''' <summary>Closes every workbook still open, without saving.</summary>
+        Public Sub Quit()
+            For Each wb As Workbook In mWorkbooks.Open_.ToArray()
+                wb.Close(False)
+            Next
+        End Sub
+    End Class
+
+    Public Class Workbooks
+        Private ReadOnly mApp As Application
+        Friend ReadOnly Open_ As New List(Of Workbook)
+
+        Friend Sub New(app As Application)
+            mApp = app
+        End Sub
+
+        ''' <summary>Reads the .xls or .xlsx file into memory; the file itself is not held open.</summary>
+        Public Function Open(Filename As String) As Workbook
+            Dim wb As New Workbook(mApp, Filename)
+            Open_.Add(wb)
+            Return wb
+        End Function
+    End Class
+
+End Namespace
