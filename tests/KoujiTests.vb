@@ -1,0 +1,64 @@
+Public Class KoujiTests
+    Private Shared Sub Enter(ByVal name As String, ByVal no As String, ByVal year As String)
+        Ui.Handlers("frmKouji") = Sub(f)
+                                      Dim k As frmKouji = DirectCast(f, frmKouji)
+                                      k.tbKojiName.Text = name
+                                      k.tbKojiNo.Text = no
+                                      k.tbKojiYear.Text = year
+                                      k.dcKyoyo.Text = "未供用"
+                                      k.cbUpdate.PerformClick()
+                                      ' A refused entry leaves the form open: go back without saving.
+                                      If k.Visible Then k.cbBack.PerformClick()
+                                  End Sub
+    End Sub
+
+    <Fact>
+    Public Sub AddedKoujiIsListedAndRenamingItRenamesItsFacilitiesAndFolder()
+        Dim dir As String = TestApp.Init()
+        TestApp.Startup(dir)
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Assert.Equal("0", main.tbKensu.Text)
+
+        Enter("国道1号橋梁補修工事", "K001", "2024")
+        main.cbNew.PerformClick()
+        Enter("国道2号橋梁新設工事", "K002", "2024")
+        main.cbNew.PerformClick()
+        Assert.Equal("2", main.tbKensu.Text)
+        Assert.Equal("K002", main.DataGridView1.Item(2, 1).Value)
+
+        TestApp.Sql(dir & "\施設情報.mdb", "INSERT INTO D010橋梁 (工事番号, 工種番号, 整理番号１) VALUES ('K001', 'D010', '20240001')")
+        Directory.CreateDirectory(dir & "/TEMP/K001/D010")
+        Ui.ClickCell(main.DataGridView1, 1, 0)
+        Assert.Equal("K001", gsKojiArray(1))
+        Enter("国道1号橋梁補修工事", "K011", "2024")
+        main.cbShuusei.PerformClick()
+
+        Assert.Equal("K011", main.DataGridView1.Item(2, 0).Value)
+        Assert.Equal("K011", TestApp.Sql(dir & "\施設情報.mdb", "SELECT 工事番号 FROM D010橋梁").Fields(0).Value)
+        Assert.True(Directory.Exists(dir & "/TEMP/K011/D010"))
+        Assert.False(Directory.Exists(dir & "/TEMP/K001"))
+        Assert.Empty(Ui.Messages)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DuplicateNumberAndOverLongNameAreRefused()
+        Dim dir As String = TestApp.Init()
+        TestApp.Startup(dir)
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Ui.Answer = DialogResult.No
+        Enter("工事", "K001", "2024")
+        main.cbNew.PerformClick()
+        Enter("別の工事", "K001", "2025")
+        main.cbNew.PerformClick()
+        Enter(New String("あ"c, 31), "K003", "2024")
+        main.cbNew.PerformClick()
+
+        Assert.Equal("1", main.tbKensu.Text)
+        Assert.StartsWith("工事番号が既存の工事情報で使用されています。", Ui.Messages(0))
+        Assert.Contains("工事名のデータが大きすぎます。", Ui.Messages.Last())
+        main.Close()
+    End Sub
+End Class
