@@ -60,6 +60,11 @@ Friend Class frmTop
         frmDataOut.Show()
     End Sub
 
+    Private Sub frmTop_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Closing the top window ends the program, whatever screens are still open.
+        Application.Exit()
+    End Sub
+
     Private Sub cbEnd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbEnd.Click
         Me.Close()
     End Sub
