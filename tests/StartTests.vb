@@ -14,7 +14,7 @@ Public Class StartTests
         ' Nothing is selected yet: only the 工事 list can be opened.
         Assert.True(top.cbKouji.Enabled)
         Assert.False(top.cbDataOut.Enabled)
-        top.Close()
+        top.Dispose()
     End Sub
 
     <Fact>
