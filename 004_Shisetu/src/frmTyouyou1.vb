@@ -58,6 +58,9 @@ Friend Class frmTyouyou1
         Dim xlSheet As Excel.Worksheet = Nothing
 
         Dim strFileName As String
+        Dim iChkCnt As Integer = giChkCnt
+        Dim sKojiNo() As String = gsKoji_no
+        Dim sKojiYear() As String = gsKoji_year
 
         intCount = 0
         If MsgBox("印刷プレビューを表示します。よろしいですか？", CType(MsgBoxStyle.Information + MsgBoxStyle.OkCancel, MsgBoxStyle), gstrSystemTitle) = MsgBoxResult.Cancel Then
@@ -66,6 +69,11 @@ Friend Class frmTyouyou1
 
         Try
             Cursor.Current = Cursors.WaitCursor
+            ' The reports are made for the 工事 selected in the list, whose facilities fill the grid,
+            ' not for the checked ones; Finally gives the checked ones back.
+            giChkCnt = 1
+            gsKoji_no = {gsKojiArray(1)}
+            gsKoji_year = {gsKojiArray(2)}
 
             For row = 0 To Me.DataGridView1.RowCount - 1
                 ' A checkbox cell holds Nothing until it is first clicked, so Nothing counts as
@@ -200,6 +208,9 @@ Friend Class frmTyouyou1
             End If
             ReleaseCOMObject(xlApp)
             xlApp = Nothing
+            giChkCnt = iChkCnt
+            gsKoji_no = sKojiNo
+            gsKoji_year = sKojiYear
         End Try
 
     End Sub
