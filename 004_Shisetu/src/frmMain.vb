@@ -61,7 +61,7 @@ Friend Class frmMain
         If e.RowIndex >= 0 Then Call mSetKoji(e.RowIndex)
     End Sub
 
-    Private Sub DataGridView1_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged
+    Private Sub DataGridView1_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         ' A tick is committed at once so the checked list follows every click.
         If DataGridView1.IsCurrentCellDirty Then DataGridView1.CommitEdit(DataGridViewDataErrorContexts.Commit)
     End Sub
