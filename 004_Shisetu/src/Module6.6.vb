@@ -55,8 +55,7 @@ Partial Module Module6
             frmDaichouIn.Txt台帳入出力.Text = "台帳読込中です..."
 
             'Excel起動
-            Dim xlApp2007_TypeGUID As Guid = New Guid("00024500-0000-0000-C000-000000000046")
-            xlApp = Activator.CreateInstance(Type.GetTypeFromCLSID(xlApp2007_TypeGUID))
+            xlApp = New Excel.Application
 
             'Excel2007から追加
             xlApp.EnableEvents = False

@@ -283,14 +283,13 @@ Partial Module Module6
                                     End If
                                 Next
                                 rsSrc = Nothing
-                                '事務所・補助番号は親から
+                                '事務所は親から
                                 rsRec.Fields("地建Ｃ").Value = PTbl親.Var地建C
                                 rsRec.Fields("地建").Value = PTbl親.Var地建
                                 rsRec.Fields("事務所Ｃ").Value = PTbl親.Var事務所C
                                 rsRec.Fields("事務所").Value = PTbl親.Var事務所
                                 rsRec.Fields("出張所Ｃ").Value = PTbl親.Var出張所C
                                 rsRec.Fields("出張所").Value = PTbl親.Var出張所
-                                rsRec.Fields("補助番号").Value = PTbl親.Var補助番号
                             End If
 
                             If blnNew Then
@@ -337,7 +336,7 @@ Partial Module Module6
                         Next iDb
 
                         If intOya = 0 Then
-                            '子・孫に写す親の事務所・補助番号
+                            '子・孫に写す親の事務所
                             rsRec = pOpenDaichoRec(gSisetuDB, strTable, strKosyu, intCnt, 0, "", "")
                             If Not rsRec.EOF Then
                                 PTbl親.Var地建C = rsRec.Fields("地建Ｃ").Value
@@ -346,7 +345,6 @@ Partial Module Module6
                                 PTbl親.Var事務所 = rsRec.Fields("事務所").Value
                                 PTbl親.Var出張所C = rsRec.Fields("出張所Ｃ").Value
                                 PTbl親.Var出張所 = rsRec.Fields("出張所").Value
-                                PTbl親.Var補助番号 = rsRec.Fields("補助番号").Value
                             End If
                             rsRec.Close() : rsRec = Nothing
                         End If
