@@ -115,7 +115,7 @@ Public Class ReportTests
         Assert.Equal("K002", gsKoji_no(0))
         Assert.Equal({"印刷プレビューを表示します。よろしいですか？"}, Ui.Messages)
         main.Close()
-        top.Close()
+        top.Dispose()
     End Sub
 
     <Fact>
@@ -147,7 +147,7 @@ Public Class ReportTests
         Assert.Equal("A2=2024年度 B2=工事名：国道2号橋梁新設工事 D2= 工事番号：K002", Line(wb, "詳細表 (8)", 2))
         Assert.Equal("A8=4 B8=工事区分 C8=2  改良", Line(wb, "詳細表 (8)", 8))
         main.Close()
-        top.Close()
+        top.Dispose()
     End Sub
 
     <Fact>
@@ -171,7 +171,7 @@ Public Class ReportTests
         Assert.Equal("A2=2024年度 B2=工事名：国道1号橋梁補修工事 D2= 工事番号：K001", Line(wb, "詳細表 (40)", 2))
         Assert.Equal("A8=4 B8=工事区分 C8=3  撤去", Line(wb, "詳細表 (40)", 8))
         main.Close()
-        top.Close()
+        top.Dispose()
     End Sub
 
     <Fact>
@@ -196,7 +196,7 @@ Public Class ReportTests
         Assert.Equal("A8=4 B8=径間数 * C8=1 D8=径間", Line(wb, "詳細表 (3)", 8))
         Assert.Equal("A7=3 B7=支間長 C7=20.5 D7=m", Line(wb, "詳細表 (4)", 7))
         main.Close()
-        top.Close()
+        top.Dispose()
     End Sub
 
     <Fact>
@@ -212,6 +212,6 @@ Public Class ReportTests
         Assert.StartsWith("帳票印刷エラーが発生しました。", Ui.Messages.Last())
         Assert.False(File.Exists(PreviewFile))
         main.Close()
-        top.Close()
+        top.Dispose()
     End Sub
 End Class
