@@ -87,10 +87,10 @@ Partial Module Module6
         On Error GoTo err
 
         '帳票テーブルに定義されている表すべてに対して行う
-        For i = 1 To UBound(gstrSisetu)
+        For i = 0 To UBound(gstrSisetu)
 
             'INDEX
-            gintHyoIdx = gintKoshuCnt(i)
+            gintHyoIdx = gintKoshuCnt(i) - 1
 
             '附図対応番号
             strHizukeHyouNo = gstrHuzuNo(i)
@@ -230,7 +230,7 @@ Partial Module Module6
         Next
 
         'Error.csvに書込み有でかつエラー検出時は１
-        If gintErrWriteFlg = 1 And blnChkErr = True Then
+        If gintErrCsvFlg = 1 And blnChkErr = True Then
             ' Returns 1 only when an error was written to Error.csv and blnChkErr is True.
             ' Otherwise it returns 0.
             ChkDataCheck = 1

@@ -258,6 +258,7 @@ Friend Class frmDataCheckDisp
 		
 		' The list is reloaded so the new check dates and marks are shown.
 		Call pKoshuList(0)
+		pbRun.Enabled = False
 		
 		'ＤＢクローズ
 		Call pPrCloseDB()
@@ -691,7 +692,7 @@ pUpdateKoshu_Err:
 		Dim strParent As String
 		Dim strSQL As String
 		Dim prKoushu As DAO.Recordset
-		Dim strSet As Integer
+		Dim strSet As Boolean
 		Dim strKo As String
 		
 		'ヘッダーの行上でクリックされた時、チェックボックスがついているセルだった時

@@ -6,4 +6,14 @@ Option Explicit On
 ''' </summary>
 Friend Class frmPrgsDlg
     Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The check runs on this thread without handling messages, and Mono's Update paints only the
+    ''' form's own window, so the label and the bar are painted here too.
+    ''' </summary>
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        Label1.Update()
+        progDispTime.Update()
+    End Sub
 End Class
