@@ -435,6 +435,7 @@ NextKojiParam:
             pbWrite.Enabled = True
         End If
         If giInputFlg = 1 Then
+            Option2.Checked = True
         End If
 
 

@@ -216,6 +216,7 @@ Partial Friend Class frmDataOut
                                     ly = ly + 1
                                 Loop
                                 aTextData.WriteLine(aCsvData)
+                                aTextData.Close()
                                 'CSVファイル書き込み
 
                                 '出力フラグの更新
@@ -227,7 +228,6 @@ Partial Friend Class frmDataOut
                                 j = j + 1
                             Loop
                             aOyaTable.Close()
-                            aTextData.Close()
                             '項目名取得テーブル作成
                             pGetKoHyoTable(gprDB, gsOyaTableName(io), gsOyaKousyuName(io))
                             ' Child tables are processed only after the whole parent loop, because

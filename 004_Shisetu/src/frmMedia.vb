@@ -11,13 +11,12 @@ Friend Class frmMedia
 	Dim isNewDir As String
 	
 	Private Sub frmMedia_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-		' gsSelPath must contain a backslash. For "C:\data\WORK01" the default name is "WORK01"
-		' and the root is "C:\data".
-		tbDir.Text = Mid(gsSelPath, InStrRev(gsSelPath, "\") + 1, Len(gsSelPath) - InStrRev(gsSelPath, "\"))
+		' For "C:\data\WORK01" the default name is "WORK01" and the root is "C:\data".
+		tbDir.Text = System.IO.Path.GetFileName(gsSelPath)
 		
 		isOldDir = tbDir.Text
 		
-		isInfRoot = Strings.Left(gsSelPath, InStrRev(gsSelPath, "\") - 1)
+		isInfRoot = System.IO.Path.GetDirectoryName(gsSelPath)
 		
 		Call TitleBer(Me, False)
 		
