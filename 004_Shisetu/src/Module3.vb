@@ -193,6 +193,58 @@ Module Module3
                 '--------------------------------------------------'98/11/20
         End Select
 
+        '-- スプレッドシートへの設定（施設DBの値、無ければ履歴DBの値）
+        Dim rData As DAO.Recordset = rRec1
+        Dim sKoumoku As String
+        Dim iRow As Short
+        If rRec1.EOF Then rData = rRec3
+        giCode = 0
+        With Spread1
+            .MaxRows = 0
+            If Not rRec2.EOF Then
+                rRec2.MoveLast()
+                .MaxRows = rRec2.RecordCount
+                rRec2.MoveFirst()
+            End If
+            ReDim stHelp(.MaxRows)
+            Do Until rRec2.EOF
+                iRow = iRow + 1
+                sKoumoku = ConvStr(rRec2.Fields(0).Value)
+                .Row = iRow
+                .Col = 1
+                .Text = sKoumoku
+                .Col = 2
+                .Text = ConvStr(rRec2.Fields(2).Value)
+                .Col = 4
+                .Text = ConvStr(rRec2.Fields(4).Value)
+                .Col = 5
+                .Text = ConvStr(rRec2.Fields(5).Value)
+                .Col = 6
+                .Text = ConvStr(rRec2.Fields(3).Value)
+                .Col = 3
+                If IsDBNull(rRec2.Fields(3).Value) Then
+                    If Not rData.EOF Then .Text = ConvStr(rData.Fields(sKoumoku).Value)
+                Else
+                    ' A code item shows its code and the decoded text of the item after it; the
+                    ' 市区町村 list is picked in frmSiKuChoSon, the other lists in a combo box.
+                    giCode = giCode + 1
+                    If ConvStr(rRec2.Fields(3).Value) = "AM999907" Then
+                        .Lock = True
+                    Else
+                        .CellType = 8
+                        Call pCodeCbSet1(Spread1, iRow, ConvStr(rRec2.Fields(3).Value))
+                    End If
+                    If Not rData.EOF Then
+                        If Not IsDBNull(rData.Fields(sKoumoku).Value) Then
+                            .Text = ConvStr(rData.Fields(sKoumoku).Value) & Space(3) & ConvStr(rData.Fields(Left(sKoumoku, Len(sKoumoku) - 1)).Value)
+                        End If
+                    End If
+                End If
+                stHelp(iRow) = ConvStr(rRec2.Fields(6).Value)
+                rRec2.MoveNext()
+            Loop
+        End With
+
         ' The facility database is closed here; the history database is not closed in this
         ' function.
         rRec1.Close()
@@ -238,6 +290,22 @@ SisetuUpdateError1:
         rRec1 = gprDB.OpenRecordset(strSQL, DAO.RecordsetTypeEnum.dbOpenDynaset) '項目DBのオープン
 
         iCodeCount = 1                                                  '98/03/10
+
+        ' Entry 0 is empty, so a chosen code can be cleared; the codes follow as "code   text".
+        With Spread1
+            .Row = iRow
+            .Col = 3
+            .TypeComboBoxIndex = 0
+            .TypeComboBoxString = ""
+            Do Until rRec1.EOF
+                .TypeComboBoxIndex = iCodeCount
+                .TypeComboBoxString = ConvStr(rRec1.Fields(0).Value) & Space(3) & ConvStr(rRec1.Fields(1).Value)
+                iCodeCount = iCodeCount + 1
+                rRec1.MoveNext()
+            Loop
+        End With
+        rRec1.Close()
+        pCodeCbSet1 = True
 
     End Function
 
@@ -296,11 +364,82 @@ SisetuUpdateError1:
             ReDim gtypeCode(giCode)
         End If
         icCount = 0
+
+        ' A child or grandchild is saved under its parent's keys; a parent takes its 附図対応番号 from
+        ' the grid.
+        gtypeTourokuKey.FuzuNo = gtypeSisetuKey.FuzuNo
+        gtypeTourokuKey.Seri1 = gtypeSisetuKey.Seri1
+        gtypeTourokuKey.Seri2 = gtypeSisetuKey.Seri2
+        gtypeTourokuKey.Seri3 = gtypeSisetuKey.Seri3
+        CopyData.Initialize()
+        CopyData.iCnt = 0
+
+        Dim vData As Object
+        Dim vCode As Object
+        Dim sData As String
+        Dim iZen As Short       '項目実際桁数（全体）
+        Dim iSyo As Short       '項目実際桁数（小数）
+        Dim iPos As Integer     '小数点の位置
+        i = start
+        Do Until rRec1.EOF
+            Spread1.GetText(3, i, vData)
+            Spread1.GetText(6, i, vCode)
+            sData = Trim(ConvStr(vData))
+            CopyData.Obj(0, i) = ConvStr(rRec1.Fields(0).Value)
+            CopyData.Obj(1, i) = ConvStr(rRec1.Fields(1).Value)
+            CopyData.Obj(2, i) = ConvStr(vData)
+            CopyData.iCnt = i
+
+            If ConvStr(vCode) <> "" Then
+                ' A code item is "code   text": the code goes to this item, the text to the item
+                ' after it, which must fit that item.
+                iPos = InStr(sData, " ")
+                If iPos = 0 Then
+                    gtypeCode(icCount).Code = sData
+                    gtypeCode(icCount).Naiyou = ""
+                Else
+                    gtypeCode(icCount).Code = Left(sData, iPos - 1)
+                    gtypeCode(icCount).Naiyou = Trim(Mid(sData, iPos))
+                End If
+                If pChkCodeNaiyou(ConvStr(rRec1.Fields(0).Value), gtypeCode(icCount).Naiyou) = 1 Then GoTo ChkError
+                icCount = icCount + 1
+            Else
+                iZen = CShort(rRec1.Fields(3).Value)
+                iSyo = CShort(IIf(IsDBNull(rRec1.Fields(4).Value), 0, rRec1.Fields(4).Value))
+                Select Case ConvStr(rRec1.Fields(2).Value)   '項目実際タイプ
+                    Case "9"
+                        ' A number, with at most total - decimals digits before the point and
+                        ' decimals after it; "?", "*" and "#" pass.
+                        sData = StrConv(sData, VbStrConv.Narrow)
+                        If sData <> "" And sData <> "?" And sData <> "*" And sData <> "#" Then
+                            If Not IsNumeric(sData) Then GoTo ChkError
+                            iPos = InStr(sData, ".")
+                            If iPos = 0 Then
+                                If Len(sData) > iZen - iSyo Then GoTo ChkError
+                            ElseIf iSyo = 0 Or iPos - 1 > iZen - 1 Or Len(sData) - iPos > iSyo Then
+                                GoTo ChkError
+                            End If
+                        End If
+                    Case "X"
+                        If Len(StrConv(sData, VbStrConv.Narrow)) > iZen Then GoTo ChkError
+                    Case "N"
+                        ' Counted in bytes, two for each wide character.
+                        If Len(StrConv(sData, VbStrConv.Wide)) * 2 > iZen Then GoTo ChkError
+                End Select
+            End If
+            If giOyaKoFlg = EnuOyaKo.gintOya And ConvStr(rRec1.Fields(1).Value) = "附図対応番号" Then
+                gtypeTourokuKey.FuzuNo = sData
+            End If
+            i = i + 1
+            rRec1.MoveNext()
+        Loop
         rRec1.Close()
 
-        ' The return value is always 0.
         Return 0
 
+ChkError:
+        rRec1.Close()
+        Return 1
 
     End Function
 
@@ -485,6 +624,15 @@ SisetuUpdateError1:
             ' the parent row, 4 copied from the child row, and 7 to 9 are the numbering keys 整理番号１
             ' to 整理番号３.
             If CInt(rRec2.Fields(3).Value) = 1 Then
+                ' The grid row of this item: a code item gives its code, any other its text.
+                Dim vData As Object
+                Spread1.GetText(6, iCols, vData)
+                If ConvStr(vData) <> "" Then
+                    wNaiyou = gtypeCode(code).Code
+                Else
+                    Spread1.GetText(3, iCols, vData)
+                    wNaiyou = Trim(ConvStr(vData))
+                End If
                 Dim w_kubuncode As String
                 w_kubuncode = ConvStr(rRec2.Fields(2).Value)
                 ' Only DB types "9" and "X" are written. Types "D" and "L" leave the field as it
@@ -671,6 +819,7 @@ SisetuUpdateError1:
         End If
 
 
+        rRec1.Fields("工事番号").Value = gtypeTourokuKey.kojiNo
         Select Case giOyaKoFlg
             Case EnuOyaKo.gintOya
                 rRec1.Fields("工種番号").Value = gsOyaKousyuName(giOyaPos)
@@ -1100,7 +1249,7 @@ SisetuUpdateError1:
             Case EnuOyaKo.gintKo
 
                 '対象工事での整理番号２の最大値を取得
-                strSQL = "SELECT Max(整理番号２) FROM  [" & gsKoTableName(giKoPos) & "] WHERE (((工事番号)= '" & SqlText(gtypeTourokuKey.kojiNo) & "') AND ((附図対応番号)='" & SqlText(gtypeTourokuKey.FuzuNo) & "') AND ((整理番号１)='" & SqlText(gtypeTourokuKey.Seri1) & "') AND ((工種番号)='" & SqlText(gsKoKousyuName(giKoPos)) & "'))"
+                strSQL = "SELECT Max(整理番号２) FROM  [" & gsKoTableName(giKoPos) & "] WHERE (((工事番号)= '" & SqlText(gtypeTourokuKey.kojiNo) & "') AND " & IIf(gtypeTourokuKey.FuzuNo <> "", "((附図対応番号)='" & SqlText(gtypeTourokuKey.FuzuNo) & "')", "((附図対応番号) IS NULL)") & " AND ((整理番号１)='" & SqlText(gtypeTourokuKey.Seri1) & "') AND ((工種番号)='" & SqlText(gsKoKousyuName(giKoPos)) & "'))"
 
                 ' The maximum is taken over a text column, so it is correct only while every
                 ' stored value is zero-padded to the same width. When no sibling exists the result
@@ -1117,7 +1266,7 @@ SisetuUpdateError1:
             Case EnuOyaKo.gintMago
 
                 '対象工事での整理番号３の最大値を取得
-                strSQL = "SELECT Max(整理番号３) FROM  [" & gsMagoTableName(giMagoPos) & "] WHERE (((工事番号)= '" & SqlText(gtypeTourokuKey.kojiNo) & "') AND ((附図対応番号)='" & SqlText(gtypeTourokuKey.FuzuNo) & "') AND ((整理番号１)='" & SqlText(gtypeTourokuKey.Seri1) & "') AND ((整理番号２)='" & SqlText(gtypeTourokuKey.Seri2) & "') AND ((工種番号)='" & SqlText(gsMagoKousyuName(giMagoPos)) & "'))"
+                strSQL = "SELECT Max(整理番号３) FROM  [" & gsMagoTableName(giMagoPos) & "] WHERE (((工事番号)= '" & SqlText(gtypeTourokuKey.kojiNo) & "') AND " & IIf(gtypeTourokuKey.FuzuNo <> "", "((附図対応番号)='" & SqlText(gtypeTourokuKey.FuzuNo) & "')", "((附図対応番号) IS NULL)") & " AND ((整理番号１)='" & SqlText(gtypeTourokuKey.Seri1) & "') AND ((整理番号２)='" & SqlText(gtypeTourokuKey.Seri2) & "') AND ((工種番号)='" & SqlText(gsMagoKousyuName(giMagoPos)) & "'))"
 
                 ' The grandchild counter is scoped to the full key: 工事番号, 附図対応番号, 整理番号１, 整理番号２ and
                 ' 工種番号. The same counter value can therefore repeat under different children.

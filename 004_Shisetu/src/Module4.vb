@@ -15,7 +15,7 @@ Module Module4
 	' 関数定義
 	Function GetExcelObject(ByRef xlFname As String, ByRef XlApp As Excel.Application, ByRef XlTemp As Excel.Workbook, ByRef XlBook As Excel.Workbook) As Boolean
 		On Error GoTo ErrHandler
-		XlApp = CreateObject("Excel.Application")
+		XlApp = New Excel.Application
 		
 		'Excelのバージョンを書き込む
 		Dim fso As New Scripting.FileSystemObject

@@ -108,7 +108,7 @@ Partial Class frmShisetuSelect
 		Me.cbDEL.BackColor = System.Drawing.SystemColors.Control
 		Me.cbDEL.Cursor = System.Windows.Forms.Cursors.Default
 		Me.cbDEL.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.cbDEL.Location = New System.Drawing.Point(241, 14)
+		Me.cbDEL.Location = New System.Drawing.Point(314, 14)
 		Me.cbDEL.Name = "cbDEL"
 		Me.cbDEL.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cbDEL.Size = New System.Drawing.Size(113, 33)
@@ -121,7 +121,7 @@ Partial Class frmShisetuSelect
 		Me.cbTuika.BackColor = System.Drawing.SystemColors.Control
 		Me.cbTuika.Cursor = System.Windows.Forms.Cursors.Default
 		Me.cbTuika.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.cbTuika.Location = New System.Drawing.Point(74, 14)
+		Me.cbTuika.Location = New System.Drawing.Point(40, 14)
 		Me.cbTuika.Name = "cbTuika"
 		Me.cbTuika.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cbTuika.Size = New System.Drawing.Size(113, 33)
@@ -134,21 +134,20 @@ Partial Class frmShisetuSelect
 		Me.cbShuusei.BackColor = System.Drawing.SystemColors.Control
 		Me.cbShuusei.Cursor = System.Windows.Forms.Cursors.Default
 		Me.cbShuusei.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.cbShuusei.Location = New System.Drawing.Point(178, 14)
+		Me.cbShuusei.Location = New System.Drawing.Point(177, 14)
 		Me.cbShuusei.Name = "cbShuusei"
 		Me.cbShuusei.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cbShuusei.Size = New System.Drawing.Size(113, 33)
 		Me.cbShuusei.TabIndex = 5
 		Me.cbShuusei.Text = "修正"
 		Me.cbShuusei.UseVisualStyleBackColor = False
-		Me.cbShuusei.Visible = False
 		'
 		'cbBack
 		'
 		Me.cbBack.BackColor = System.Drawing.SystemColors.Control
 		Me.cbBack.Cursor = System.Windows.Forms.Cursors.Default
 		Me.cbBack.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.cbBack.Location = New System.Drawing.Point(408, 14)
+		Me.cbBack.Location = New System.Drawing.Point(451, 14)
 		Me.cbBack.Name = "cbBack"
 		Me.cbBack.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cbBack.Size = New System.Drawing.Size(113, 33)

@@ -109,7 +109,7 @@ Friend Class frmShisetuSelect
 					ElseIf giOyaKoFlg = 1 Then
 						giTurokuKoFlg = 1
 						' Seri1 is still set from the parent selection and narrows the delete.
-						gtypeSisetuKey.Seri2 = ConvStr(DataGridView1(8, row).Value)
+						gtypeSisetuKey.Seri2 = ConvStr(DataGridView1(DataGridView1.ColumnCount - 1, row).Value)
 
 						'子削除
 						strSQL = "DELETE * FROM [" & gsKoTableName(giKoPos) & "] WHERE [工事番号] = '" & mSqlStr(gsKojiArray(1)) & "' and 整理番号１='" & mSqlStr(gtypeSisetuKey.Seri1) & "' and 整理番号２='" & mSqlStr(gtypeSisetuKey.Seri2) & "'"
@@ -123,7 +123,7 @@ Friend Class frmShisetuSelect
 
 					ElseIf giOyaKoFlg = 2 Then
 						' Seri1 and Seri2 are still set from the higher levels.
-						gtypeSisetuKey.Seri3 = ConvStr(DataGridView1(8, row).Value)
+						gtypeSisetuKey.Seri3 = ConvStr(DataGridView1(DataGridView1.ColumnCount - 1, row).Value)
 
 						'孫削除
 						strSQL = "DELETE * FROM [" & gsMagoTableName(giMagoPos) & "] WHERE [工事番号] = '" & mSqlStr(gsKojiArray(1)) & "' and 整理番号１='" & mSqlStr(gtypeSisetuKey.Seri1) & "' and 整理番号２='" & mSqlStr(gtypeSisetuKey.Seri2) & "' and 整理番号３='" & mSqlStr(gtypeSisetuKey.Seri3) & "'"
@@ -144,7 +144,42 @@ Friend Class frmShisetuSelect
 	End Sub
 
 	Private Sub cbShuusei_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbShuusei.Click
+		' The first checked row is opened, with its keys read as cbDEL reads them, in the entry
+		' form for a table with (frmShisetuSet2) or without (frmShisetuSet) tables below it.
+		For row = 0 To DataGridView1.RowCount - 1
+			If DataGridView1(0, row).Value IsNot Nothing AndAlso CBool(DataGridView1(0, row).Value) Then
+				giShisetu = 1	 '施設選択
+				If giOyaKoFlg = 0 Then
+					giTurokuOyaFlg = 1
+					gsShubetu_name = ConvStr(DataGridView1(1, row).Value)
+					For i = 0 To giOyaTableSu - 1
+						If gsOyaKousyu(i) = gsShubetu_name Then
+							giOyaPos = i
+							Exit For
+						End If
+					Next
+					gtypeSisetuKey.FuzuNo = ConvStr(DataGridView1(2, row).Value)
+					gtypeSisetuKey.Seri1 = ConvStr(DataGridView1(8, row).Value)
+					gtypeSisetuKey.Seri2 = ""
+					gtypeSisetuKey.Seri3 = ""
+					Call GetKoTableName()
+				ElseIf giOyaKoFlg = 1 Then
+					giTurokuKoFlg = 1
+					gtypeSisetuKey.Seri2 = ConvStr(DataGridView1(DataGridView1.ColumnCount - 1, row).Value)
+					Call pGetMagoTableName()
+				Else
+					gtypeSisetuKey.Seri3 = ConvStr(DataGridView1(DataGridView1.ColumnCount - 1, row).Value)
+				End If
 
+				Me.Hide()
+				If (giOyaKoFlg = 0 And giKoTableSu > 0) Or (giOyaKoFlg = 1 And giMagoTableSu > 0) Then
+					frmShisetuSet2.ShowDialog()
+				Else
+					frmShisetuSet.ShowDialog()
+				End If
+				Exit Sub
+			End If
+		Next
 	End Sub
 
 	Private Sub cbTuika_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTuika.Click
@@ -327,10 +362,11 @@ Friend Class frmShisetuSelect
 				If SetuName.Substring(SetuName.Length - 1) <> "Ｃ" Then
 					'要素数が少ない場合、追加する
 					If ci > lColmnSu - 2 Then
-						DataGridView1.Columns.Add(New Windows.Forms.DataGridViewColumn)
+						DataGridView1.Columns.Add(New Windows.Forms.DataGridViewTextBoxColumn)
 					End If
 
 					DataGridView1.Columns(ci).HeaderText = ConvStr(rs.Fields(0).Value)
+					DataGridView1.Columns(ci).Visible = True
 					ci = ci + 1
 				End If
 				rs.MoveNext()
@@ -339,7 +375,7 @@ Friend Class frmShisetuSelect
 			For a = DataGridView1.ColumnCount - 1 To ci + 1 Step -1
 				DataGridView1.Columns.RemoveAt(a)
 			Next
-			DataGridView1.Columns(ci - 1).Visible = False
+			DataGridView1.Columns(ci).Visible = False
 
 			Dim rowCnt As Integer
 			rowCnt = 0
@@ -354,7 +390,7 @@ Friend Class frmShisetuSelect
 				' The field list is walked again for every record, so it is rewound here.
 				rs.MoveFirst()
 				Dim colCnt As Integer
-				colCnt = 2
+				colCnt = 1
 				While Not rs.EOF
 					If RetSisetsu_name <> ConvStr(rs.Fields(1).Value) Then
 						Dim strCol As String
@@ -456,7 +492,7 @@ Friend Class frmShisetuSelect
                 DataGridView1(0, e.RowIndex).Value = False
             End If
 
-            ' Delete is enabled only while at least one row is ticked.
+            ' Delete and modify are enabled only while at least one row is ticked.
             cbDEL.Enabled = False
             For row = 0 To DataGridView1.RowCount - 1
                 If DataGridView1(0, row).Value IsNot Nothing AndAlso CBool(DataGridView1(0, row).Value) Then
@@ -464,6 +500,7 @@ Friend Class frmShisetuSelect
                     Exit For
                 End If
             Next
+            cbShuusei.Enabled = cbDEL.Enabled
 
         End If
     End Sub
@@ -473,4 +510,16 @@ Friend Class frmShisetuSelect
         moveF1.Left = (Me.Width - moveF1.Width) \ 2
         moveF3.Left = (Me.Width - moveF3.Width) \ 2
     End Sub
+
+    ''' <summary>
+    ''' Each screen opens the next with ShowDialog after hiding or closing itself, so a screen can be
+    ''' asked for again while its own earlier ShowDialog is still waiting further down. Mono refuses to
+    ''' show such a form modally again (it stays modal until that ShowDialog returns); a new one is shown.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        If Not Modal Then Return MyBase.ShowDialog()
+        Using f As New frmShisetuSelect()
+            Return f.ShowDialog()
+        End Using
+    End Function
 End Class

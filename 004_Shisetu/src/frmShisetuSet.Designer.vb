@@ -34,6 +34,7 @@
 	Public WithEvents Label2 As System.Windows.Forms.Label
 	Public WithEvents moveF1 As System.Windows.Forms.Panel
 	Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+	Public WithEvents spShubetuSakusei As Spread.SpreadGrid
 	'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
 	'Windows フォーム デザイナを使用して修正できます。
 	'コード エディタを使って修正しないでください。
@@ -59,6 +60,7 @@
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Picture1 = New System.Windows.Forms.PictureBox()
+        Me.spShubetuSakusei = New Spread.SpreadGrid()
         Me.moveF3.SuspendLayout()
         Me.moveF1.SuspendLayout()
         Me.SuspendLayout()
@@ -391,6 +393,20 @@
         Me.Picture1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.Picture1.Name = "Picture1"
         '
+        'spShubetuSakusei
+        '
+        Me.spShubetuSakusei.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.spShubetuSakusei.RowHeadersVisible = False
+        Me.spShubetuSakusei.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() { _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "ＤＢ項目名", .Visible = False, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "項目名", .ReadOnly = True, .Width = 150, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "入力欄", .Width = 200, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "単位", .ReadOnly = True, .Width = 50, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "標記形式", .ReadOnly = True, .Width = 70, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+            New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "コード変換表ＮＯ", .ReadOnly = True, .Visible = False, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}})
+        Me.spShubetuSakusei.TabIndex = 0
+        Me.spShubetuSakusei.Name = "spShubetuSakusei"
+        '
         'frmShisetuSet
         '
         Me.Controls.Add(moveF3)
@@ -410,6 +426,7 @@
         Me.moveF1.Controls.Add(tbShisetu)
         Me.moveF1.Controls.Add(Label1)
         Me.moveF1.Controls.Add(Label2)
+        Me.Picture1.Controls.Add(spShubetuSakusei)
         Me.moveF3.ResumeLayout(False)
         Me.moveF1.ResumeLayout(False)
         Me.ResumeLayout(False)

@@ -119,7 +119,7 @@ Friend Class frmShisetuSet
         Me.Show()
     End Sub
     Private Sub cbDataHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDataHelp.Click
-        Dim cntrl As Object
+        Dim cntrl As Object = spShubetuSakusei
         If stHelp(cntrl.ActiveRow) = "" Then
             MsgBox("その項目の解説は存在しません。")
         Else
@@ -183,6 +183,11 @@ Friend Class frmShisetuSet
         inRtn = pPrCloseDB() 'ClosePrintDB()
         inRtn = pSisetuCloseDB() 'CloseSikutyosonDB()
         Cursor.Current = System.Windows.Forms.Cursors.Default
+
+        ' The grid is written to tmp.xls, and that book is opened for the preview.
+        If spShubetuSakusei.ExportToExcel(strFileName2, "") Then
+            bRc = GetExcelObject(strFileName2, xlApp, xlBook, xlBook)
+        End If
 
         ' Excelが正常に開かれた
 
@@ -268,7 +273,7 @@ ERROR_Renamed:
     Private Sub cbImgSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbImgSet.Click
         Dim msg, MsgStr As String
         Dim inRtn, i As Short
-        Dim cntrl As Object
+        Dim cntrl As Object = spShubetuSakusei
         Dim stName As Object
         If iHozonFlg = 1 Or giSikutyosonFlg = 1 Then
             If giShisetu = 0 Then
@@ -295,7 +300,7 @@ ERROR_Renamed:
         gsKoji_no = Nothing
         ReDim gsKoji_no(0)
         ' Only the first construction job is passed on, in a one-element array (index 0).
-        gsKoji_no(0) = gsKojiArray(0)
+        gsKoji_no(0) = gsKojiArray(1)
         gtImgSel.tKosh = gsOyaKousyuName(giOyaPos)
         gtImgSel.tFuzu = gtypeSisetuKey.FuzuNo
         gtImgSel.tSei1 = gtypeSisetuKey.Seri1
@@ -317,7 +322,7 @@ ERROR_Renamed:
     End Sub
     Private Sub cmdRet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRet.Click
         Dim i As Short
-        Dim cntrl As Object
+        Dim cntrl As Object = spShubetuSakusei
         cntrl.Col = 3
         ' Column 3 is filled from the saved previous input, one row per entry. It stops at the
         ' grid's row count if the copy has more entries. Any non-empty value marks the form as
@@ -332,7 +337,7 @@ ERROR_Renamed:
     Private Sub frmShisetuSet_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim inRtn As Short
         Dim stTable As String 'テーブル名
-        Dim stSikuTab As Object 'テーブル名
+        Dim stSikuTab As Object = spShubetuSakusei 'テーブル名
         ifrmflg = 1
         giSikutyosonFlg = 0
         iHozonFlg = 0
@@ -428,13 +433,13 @@ ERROR_Renamed:
     End Sub
 	
 	
-    Private Sub spShubetuSakusei_Change(ByVal Col As Integer, ByVal Row As Integer)
+    Private Sub spShubetuSakusei_Change(ByVal Col As Integer, ByVal Row As Integer) Handles spShubetuSakusei.Change
         ' Changes made during Load are ignored, so a freshly opened form does not ask to save.
         If ifrmflg = 1 Then Exit Sub
         iHozonFlg = 1
     End Sub
-    Private Sub spShubetuSakusei_Click(ByVal Col As Integer, ByVal Row As Integer)
-        Dim cntrl As Object
+    Private Sub spShubetuSakusei_Click(ByVal Col As Integer, ByVal Row As Integer) Handles spShubetuSakusei.Click
+        Dim cntrl As Object = spShubetuSakusei
         If Col = 3 Then
             cntrl.Row = Row
             cntrl.Col = 6
@@ -445,7 +450,7 @@ ERROR_Renamed:
                 giRow = CShort(Row)
                 Me.Enabled = False
                 Cursor.Current = System.Windows.Forms.Cursors.Default
-                frmSiKuChoSon.ShowDialog()
+                frmSiKuChoSon.ShowDialog(Me)
             End If
         End If
         Me.Enabled = True
@@ -455,7 +460,7 @@ ERROR_Renamed:
     ''' Returns 0 on success and 1 on failure; every caller stops on 1 and keeps the form open.
     ''' </summary>
     Private Function mDataSave1() As Object
-        Dim stTokoKijyo As Object
+        Dim stTokoKijyo As Object = spShubetuSakusei
         Dim inRtn As Short
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         gtypeTourokuKey.kojiNo = gtypeSisetuKey.kojiNo
@@ -506,8 +511,8 @@ errRtn1:
         Cursor.Current = System.Windows.Forms.Cursors.Default
         mDataSave1 = 1
     End Function
-    Private Sub spShubetuSakusei_EditMode(ByVal Col As Integer, ByVal Row As Integer, ByVal Mode As Short, ByVal ChangeMade As Boolean)
-        Dim cntrl As Object
+    Private Sub spShubetuSakusei_EditMode(ByVal Col As Integer, ByVal Row As Integer, ByVal Mode As Short, ByVal ChangeMade As Boolean) Handles spShubetuSakusei.EditMode
+        Dim cntrl As Object = spShubetuSakusei
         ' Only acts when Mode is nonzero.
         If Mode = 0 Then Exit Sub
         cntrl.Col = Col
@@ -525,4 +530,16 @@ errRtn1:
         End If
         cntrl = Nothing
     End Sub
+
+    ''' <summary>
+    ''' Each screen opens the next with ShowDialog after hiding or closing itself, so a screen can be
+    ''' asked for again while its own earlier ShowDialog is still waiting further down. Mono refuses to
+    ''' show such a form modally again (it stays modal until that ShowDialog returns); a new one is shown.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        If Not Modal Then Return MyBase.ShowDialog()
+        Using f As New frmShisetuSet()
+            Return f.ShowDialog()
+        End Using
+    End Function
 End Class

@@ -21,6 +21,8 @@
     Public WithEvents lbKoMago As System.Windows.Forms.Label
     Public WithEvents _moveF2_0 As System.Windows.Forms.Panel
 	Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+	Public WithEvents spShubetuSakusei As Spread.SpreadGrid
+	Public WithEvents spKo_Mago As Spread.SpreadGrid
 	'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
 	'Windows フォーム デザイナを使用して変更できます。
 	'コード エディタを使って変更しないでください。
@@ -48,6 +50,8 @@
 		Me._moveF2_0 = New System.Windows.Forms.Panel()
 		Me.lbKoMago = New System.Windows.Forms.Label()
 		Me.Picture1 = New System.Windows.Forms.PictureBox()
+		Me.spShubetuSakusei = New Spread.SpreadGrid()
+		Me.spKo_Mago = New Spread.SpreadGrid()
 		Me.moveF3 = New System.Windows.Forms.Panel()
 		Me.cbDataHelp = New System.Windows.Forms.Button()
 		Me.cbDaichoOut = New System.Windows.Forms.Button()
@@ -89,6 +93,7 @@
 		'
 		Me._moveF2_0.BackColor = System.Drawing.SystemColors.Control
 		Me._moveF2_0.Controls.Add(Me.lbKoMago)
+		Me._moveF2_0.Controls.Add(Me.spKo_Mago)
 		Me._moveF2_0.Cursor = System.Windows.Forms.Cursors.Default
 		Me._moveF2_0.ForeColor = System.Drawing.SystemColors.ControlText
 		Me.moveF2.SetIndex(Me._moveF2_0, CType(0, Short))
@@ -113,6 +118,16 @@
 		Me.lbKoMago.Text = "詳細情報"
 		Me.lbKoMago.TextAlign = System.Drawing.ContentAlignment.TopCenter
 		'
+		'spKo_Mago
+		'
+		Me.spKo_Mago.ColumnHeadersVisible = False
+		Me.spKo_Mago.RowHeadersVisible = False
+		Me.spKo_Mago.Columns.Add(New System.Windows.Forms.DataGridViewButtonColumn With {.Width = 180, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable})
+		Me.spKo_Mago.Location = New System.Drawing.Point(8, 24)
+		Me.spKo_Mago.Name = "spKo_Mago"
+		Me.spKo_Mago.Size = New System.Drawing.Size(193, 277)
+		Me.spKo_Mago.TabIndex = 17
+		'
 		'Picture1
 		'
 		Me.Picture1.BackColor = System.Drawing.SystemColors.Control
@@ -124,6 +139,21 @@
 		Me.Picture1.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.Picture1.Size = New System.Drawing.Size(513, 297)
 		Me.Picture1.TabIndex = 1
+		Me.Picture1.Controls.Add(Me.spShubetuSakusei)
+		'
+		'spShubetuSakusei
+		'
+		Me.spShubetuSakusei.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.spShubetuSakusei.RowHeadersVisible = False
+		Me.spShubetuSakusei.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() { _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "ＤＢ項目名", .Visible = False, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "項目名", .ReadOnly = True, .Width = 150, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "入力欄", .Width = 200, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "単位", .ReadOnly = True, .Width = 50, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "標記形式", .ReadOnly = True, .Width = 70, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}, _
+			New System.Windows.Forms.DataGridViewTextBoxColumn With {.HeaderText = "コード変換表ＮＯ", .ReadOnly = True, .Visible = False, .SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable}})
+		Me.spShubetuSakusei.Name = "spShubetuSakusei"
+		Me.spShubetuSakusei.TabIndex = 0
 		'
 		'moveF3
 		'

@@ -185,7 +185,7 @@ Friend Class frmShisetuSet2
 
 
     Private Sub cbDataHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDataHelp.Click
-        Dim SpKouji As Object
+        Dim SpKouji As Object = spShubetuSakusei
 
         'アクティブな行のヘルプを表示する
         With SpKouji
@@ -301,6 +301,11 @@ Pri_001:
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
+        ' The grid is written to tmp.xls, and that book is opened for the preview.
+        If spShubetuSakusei.ExportToExcel(stTmp, "") Then
+            b = GetExcelObject(stTmp, xlApp, xlWB, xlWS)
+            If b Then iNum = xlWB.Worksheets.Count
+        End If
 
         If b = False Then
             MsgBox("Excelファイルを正常に開くことができませんでした。", MsgBoxStyle.Critical)
@@ -419,7 +424,7 @@ Err_PrintPreView:
         Dim i As Short
 
         Dim stValue As Object
-        Dim SpKouji As Object
+        Dim SpKouji As Object = spShubetuSakusei
 
         '2010/11/26
         '上書き処理を呼ぶためのコードです
@@ -474,7 +479,7 @@ Err_PrintPreView:
             ' The image form receives only the current project number.
             gsKoji_no = Nothing
             ReDim gsKoji_no(0)
-            gsKoji_no(0) = gsKojiArray(0)
+            gsKoji_no(0) = gsKojiArray(1)
             gtImgSel.tKosh = gsOyaKousyuName(giOyaPos)
             gtImgSel.tFuzu = gtypeSisetuKey.FuzuNo
             gtImgSel.tSei1 = gtypeSisetuKey.Seri1
@@ -506,7 +511,7 @@ Err_PrintPreView:
     Private Sub cmdRet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRet.Click
 
         Dim i As Short
-        Dim SpKouji As Object
+        Dim SpKouji As Object = spShubetuSakusei
         With SpKouji
             .Col = 3
             ' Copies the saved column into column 3, stopping at the grid's last row. Only a
@@ -562,7 +567,7 @@ Err_PrintPreView:
     End Sub
 
 
-    Private Sub spKo_Mago_ButtonClicked(ByVal Col As Integer, ByVal Row As Integer, ByVal ButtonDown As Short)
+    Private Sub spKo_Mago_ButtonClicked(ByVal Col As Integer, ByVal Row As Integer, ByVal ButtonDown As Short) Handles spKo_Mago.ButtonClicked
 
         Dim stMSG As String
         Dim iAns As Short
@@ -611,10 +616,10 @@ Err_PrintPreView:
         '親が読みだされていない状態
         If giOyaKoFlg = 0 Then
             giOyaKoFlg = 1
-            giKoPos = Row
+            giKoPos = Row - 1
         ElseIf giOyaKoFlg = 1 Then
             giOyaKoFlg = 2
-            giMagoPos = Row
+            giMagoPos = Row - 1
         End If
 
         Me.Close()
@@ -629,7 +634,7 @@ Err_PrintPreView:
         Dim iRsu As Short
         Dim stSql As String
         Dim stTable As String
-        Dim dbRecord As Object
+        Dim dbRecord As Object = spShubetuSakusei
 
         If frmShisetuSet2W <> 0 And frmShisetuSet2H <> 0 Then
             Me.Width = VB6.TwipsToPixelsX(frmShisetuSet2W)
@@ -660,6 +665,16 @@ Err_PrintPreView:
 
         '空データセット
         iRsu = pSetSisetuData(dbRecord)
+
+        '子・孫施設のボタン
+        With spKo_Mago
+            .MaxRows = If(giOyaKoFlg = 0, giKoTableSu, giMagoTableSu)
+            .Col = 1
+            For i As Short = 1 To .MaxRows
+                .Row = i
+                .Text = If(giOyaKoFlg = 0, gsKoSisetuName(i - 1), gsMagoSisetuName(i - 1))
+            Next
+        End With
 
         '施設情報データベースクローズ 09/01/16
         iRsu = pPrCloseDB()
@@ -693,19 +708,19 @@ Err_PrintPreView:
     End Sub
 
 
-    Private Sub spShubetuSakusei_Change(ByVal Col As Integer, ByVal Row As Integer)
+    Private Sub spShubetuSakusei_Change(ByVal Col As Integer, ByVal Row As Integer) Handles spShubetuSakusei.Change
         ' Changes made while the form is loading are not counted as edits.
         If ifrmflg = 1 Then Exit Sub
         iHozonFlg = 1
     End Sub
 
-    Private Sub spShubetuSakusei_Click(ByVal Col As Integer, ByVal Row As Integer)
+    Private Sub spShubetuSakusei_Click(ByVal Col As Integer, ByVal Row As Integer) Handles spShubetuSakusei.Click
 
         Dim stMSG As String
         Dim iHani As Short
         Dim iAns As Short
         Dim dbRecord As Object
-        Dim SpKouji As Object
+        Dim SpKouji As Object = spShubetuSakusei
 
 
         With SpKouji
@@ -721,7 +736,7 @@ Err_PrintPreView:
                     ' any click.
                     Me.Enabled = False
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-                    frmSiKuChoSon.ShowDialog()
+                    frmSiKuChoSon.ShowDialog(Me)
                 ElseIf .Value = "" Then
 
                 End If
@@ -737,7 +752,7 @@ Err_PrintPreView:
     ''' check fails. Every caller treats 1 as "stay on this screen".
     ''' </summary>
     Private Function mDataSave() As Object
-        Dim jj As Object
+        Dim jj As Object = spShubetuSakusei
         Dim stMSG As String
         Dim Ret As Short
         Dim i As Integer
@@ -817,8 +832,8 @@ HozonErr:
     End Function
 
 
-    Private Sub spShubetuSakusei_EditMode(ByVal Col As Integer, ByVal Row As Integer, ByVal Mode As Short, ByVal ChangeMade As Boolean)
-        Dim SpKouji As Object
+    Private Sub spShubetuSakusei_EditMode(ByVal Col As Integer, ByVal Row As Integer, ByVal Mode As Short, ByVal ChangeMade As Boolean) Handles spShubetuSakusei.EditMode
+        Dim SpKouji As Object = spShubetuSakusei
 
         If Mode = 0 Then
             Exit Sub
@@ -935,5 +950,17 @@ HozonErr:
     Private Function SqlStr(ByVal stValue As String) As String
         ' Example: a'b becomes a''b, so the value stays inside one quoted literal.
         SqlStr = Replace(stValue, "'", "''")
+    End Function
+
+    ''' <summary>
+    ''' Each screen opens the next with ShowDialog after hiding or closing itself, so a screen can be
+    ''' asked for again while its own earlier ShowDialog is still waiting further down. Mono refuses to
+    ''' show such a form modally again (it stays modal until that ShowDialog returns); a new one is shown.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        If Not Modal Then Return MyBase.ShowDialog()
+        Using f As New frmShisetuSet2()
+            Return f.ShowDialog()
+        End Using
     End Function
 End Class

@@ -415,6 +415,23 @@ Friend Class frmShubetuSelect
 
         DataGridView1.ClearSelection()
 
+        ' 新規作成: a facility of the double-clicked kind is entered, in frmShisetuSet2 when the
+        ' kind has child tables.
+        If e.RowIndex < 0 Then Exit Sub
+        If Not pPrOpenDB() Then Exit Sub
+        If Not GetShisetuName(ConvStr(DataGridView1.Item(1, e.RowIndex).Value), ConvStr(DataGridView1.Item(0, e.RowIndex).Value)) Then Exit Sub
+        Call pPrCloseDB()
+        Call GetKoTableName()
+
+        Me.Hide()
+        If giKoTableSu > 0 Then
+            frmShisetuSet2.ShowDialog()
+        Else
+            frmShisetuSet.ShowDialog()
+        End If
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+
     End Sub
 
     Private Sub DataGridView1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridView1.KeyDown
@@ -423,4 +440,15 @@ Friend Class frmShubetuSelect
         e.Handled = True
     End Sub
 
+    ''' <summary>
+    ''' Each screen opens the next with ShowDialog after hiding or closing itself, so a screen can be
+    ''' asked for again while its own earlier ShowDialog is still waiting further down. Mono refuses to
+    ''' show such a form modally again (it stays modal until that ShowDialog returns); a new one is shown.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        If Not Modal Then Return MyBase.ShowDialog()
+        Using f As New frmShubetuSelect()
+            Return f.ShowDialog()
+        End Using
+    End Function
 End Class

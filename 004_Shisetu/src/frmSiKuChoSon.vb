@@ -27,6 +27,12 @@ Friend Class frmSiKuChoSon
             MsgBox("市区町村を選択して下さい。", MsgBoxStyle.Exclamation, "市区町村選択")
             Exit Sub
         End If
+        ' The code and name go to the input column of row giRow of the entry form that opened this one.
+        With CObj(Owner).spShubetuSakusei
+            .Row = giRow
+            .Col = 3
+            .Text = ConvStr(DataGridView1.CurrentRow.Cells(0).Value) & Space(3) & ConvStr(DataGridView1.CurrentRow.Cells(1).Value)
+        End With
         giSikutyosonFlg = 1
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()

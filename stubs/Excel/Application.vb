@@ -30,6 +30,13 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The windows of the open workbooks, one each, named by the workbook's file name.</summary>
+        Public ReadOnly Property Windows As Windows
+            Get
+                Return New Windows(mWorkbooks)
+            End Get
+        End Property
+
         Public ReadOnly Property Application As Application
             Get
                 Return Me
@@ -64,6 +71,29 @@ Namespace Microsoft.Office.Interop.Excel
             Open_.Add(wb)
             Return wb
         End Function
+    End Class
+
+    Public Class Windows
+        Private ReadOnly mWorkbooks As Workbooks
+
+        Friend Sub New(workbooks As Workbooks)
+            mWorkbooks = workbooks
+        End Sub
+
+        ''' <summary>The window of the open workbook whose file has this name (any case).</summary>
+        Default Public ReadOnly Property Item(Index As Object) As Window
+            Get
+                For Each wb As Workbook In mWorkbooks.Open_
+                    If String.Equals(System.IO.Path.GetFileName(wb.SourcePath), CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return wb.Window
+                Next
+                Throw New System.Runtime.InteropServices.COMException("Invalid index.", &H8002000B)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A workbook's window; nothing is shown here, so Visible is only kept.</summary>
+    Public Class Window
+        Public Property Visible As Boolean = True
     End Class
 
 End Namespace

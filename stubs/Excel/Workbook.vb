@@ -12,6 +12,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly App As Application
         Friend ReadOnly Book As IWorkbook
         Friend ReadOnly SourcePath As String
+        Friend ReadOnly Window As New Window
         Private ReadOnly mWrappers As New Dictionary(Of ISheet, Worksheet)
         Private ReadOnly mStyles As New Dictionary(Of String, ICellStyle)
         Private mFormatter As DataFormatter
