@@ -632,6 +632,8 @@ ChkError:
                 Else
                     Spread1.GetText(3, iCols, vData)
                     wNaiyou = Trim(ConvStr(vData))
+                    ' A number is checked in its narrow form, and saved so.
+                    If ConvStr(rRec2.Fields(2).Value) = "9" Then wNaiyou = StrConv(wNaiyou, VbStrConv.Narrow)
                 End If
                 Dim w_kubuncode As String
                 w_kubuncode = ConvStr(rRec2.Fields(2).Value)
