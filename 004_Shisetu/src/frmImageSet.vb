@@ -870,9 +870,9 @@ Friend Class frmImageSet
             Dim rcSet2 As DAO.Recordset
 
             filePath = filename
-            ' Only the part after the last "\" is kept. The full path stays in filePath for the
-            ' copy at save time.
-            msg = Mid(filePath, InStrRev(filePath, "\") + 1, Len(filePath) - InStrRev(filePath, "\"))
+            ' Only the file name is kept. The full path stays in filePath for the copy at save
+            ' time.
+            msg = Path.GetFileName(filePath)
 
             i = 0
             msg = UCase(msg)
@@ -1042,7 +1042,7 @@ Friend Class frmImageSet
             Dim rcSet As DAO.Recordset
 
             filePath = filename
-            msg = Mid(filePath, InStrRev(filePath, "\") + 1, Len(filePath) - InStrRev(filePath, "\"))
+            msg = Path.GetFileName(filePath)
 
             i = 0
             msg = UCase(msg)
@@ -1146,12 +1146,11 @@ Friend Class frmImageSet
         If gblnImageFlg Then
             frmImageMount.ShowDialog()
             frmImageMount.Dispose()
-            ' The list is reloaded because frmImageMount may have changed the saved images. After
-            ' the thumbnail form there is no reload.
-            SetSpread()
         Else
             frmImageThumb.ShowDialog()
         End If
+        ' The lists are reloaded because either form may have changed the saved images.
+        SetSpread()
 
         Me.Show()
 

@@ -138,9 +138,11 @@ Friend Class frmImageThumb
 
             f = fs.GetFile(ImageKitThumb1(intImgKbn).ThumbArrayPathName & "\" & ImageKitThumb1(intImgKbn).ThumbArrayFileName)
 
-            ' Overwrite is on, so re-registering a file that is already in the working folder
-            ' replaces it.
-            f.Copy(strDPath & "\" & ImageKitThumb1(intImgKbn).ThumbArrayFileName, True)
+            ' A dropped file is copied into the working folder; one listed from that folder is in
+            ' place already, and a copy onto itself fails.
+            If ImageKitThumb1(intImgKbn).ThumbArrayPathName <> strDPath Then
+                f.Copy(strDPath & "\" & ImageKitThumb1(intImgKbn).ThumbArrayFileName, True)
+            End If
 
             f = Nothing
 
@@ -371,7 +373,7 @@ Friend Class frmImageThumb
 
 		'施設名 , 工事名 , 工種 , 附図対応番号 , 番号 をセットする
 
-		tbKojiName.Text = gsOrgArray(1)
+		tbKojiName.Text = gsOrgArray(0)
 
 		tbShisetuName.Text = gtImgSel.tName
 
@@ -482,6 +484,7 @@ Friend Class frmImageThumb
 
             ' The dropped file is already in the viewer, so a rejected name removes the entry at
             ' mintDispImgNum.
+            mintMaxImg(Index) = mintMaxImg(Index) - 1
             ImageKitThumb1(Index).Delete(mintDispImgNum)
 
 			MsgBox("指定したファイルのファイル名が半角英数字で８文字以内＋拡張子３文字以内の形式となっていません。" & vbCrLf & "ファイル名を修正し再度、行ってください。", MsgBoxStyle.Exclamation, "ファイル名エラー")
@@ -759,8 +762,8 @@ Friend Class frmImageThumb
             End If
 
         End If
+		' frmImageSet, hidden while this dialog is open, shows itself again.
 		Me.Close()
-		frmImageSet.ShowDialog()
 	End Sub
 	
 	'機能 :登録ボタンをクリックされた時の処理
@@ -821,8 +824,6 @@ Friend Class frmImageThumb
         Result = pSisetuCloseDB()
 
         Me.Close()
-
-        frmImageSet.ShowDialog()
 
     End Sub
 	
