@@ -23,7 +23,6 @@ Partial Friend Class frmImageMount
         Dim Bairitu As Double
         Dim wPitch As Integer
         Dim ret As Boolean
-        Dim strWork As String
         Dim strFolder As String
         Dim dblWidth() As Integer
         Dim dblHeight() As Integer
@@ -36,9 +35,8 @@ Partial Friend Class frmImageMount
             Exit Sub
         End If
 
-        ' The drive is kept apart from the folder because ChDir does not change the current drive;
-        ' both are restored after saving.
-        strWork = Strings.Left(CurDir(), 1)
+        ' The current folder is restored after saving; ChDir with the full path takes the drive
+        ' with it.
         wFileName = CurDir()
 
         '合成画像用に白の画像を作成
@@ -477,7 +475,6 @@ Partial Friend Class frmImageMount
         Next
 
         '' 今までのディレクトリに戻る
-        ChDrive(strWork)
         ChDir(wFileName)
 
 

@@ -457,7 +457,7 @@ Partial Friend Class frmImageMount
                     '---工事区分Ｃ--------------------------------------------------------
                     .Fields("工事区分Ｃ").Value = Mid(Me.cmbDataKbn(0).Text, 1, 1)
                     '---工事区分----------------------------------------------------------
-                    .Fields("工事区分").Value = Mid(Me.cmbDataKbn(0).Text, 3)
+                    .Fields("工事区分").Value = Mid(Me.cmbDataKbn(0).Text, InStr(Me.cmbDataKbn(0).Text, Space(1)) + 2)
                     '---図面種別Ｃ--------------------------------------------------------
                     .Fields("図面種別Ｃ").Value = Mid(Me.cmbZumen.Text, 1, InStr(Me.cmbZumen.Text, Space(1)) - 1)
                     '---図面種別----------------------------------------------------------
@@ -532,9 +532,8 @@ Partial Friend Class frmImageMount
         ' F1 is sent so that the form's help opens as if the key had been pressed.
         SendKeys.Send("{F1}")
     End Sub
-    Private Sub cmbDataKbn_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDataKbn.SelectedIndexChanged
+    Private Sub cmbDataKbn_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDataKbn.SelectedIndexChanged, cmbZumen.SelectedIndexChanged, cmbPattern.SelectedIndexChanged
         '20110816 Modify Start 
-        Dim Index As Short = cmbDataKbn.GetIndex(eventSender)
         ' Index 0 is the blank entry and -1 means nothing is chosen. Run is enabled only when all
         ' three combos hold a real selection.
         If cmbDataKbn(0).SelectedIndex < 1 Or Me.cmbZumen.SelectedIndex < 1 Or Me.cmbPattern.SelectedIndex < 1 Then
@@ -543,6 +542,156 @@ Partial Friend Class frmImageMount
             pbRun.Enabled = True
         End If
         '20110816 Modify End
+    End Sub
+    Private Sub frmImageMount_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        Dim i As Short
+
+        ' 1 drawings, 2 photos: the list the caller's button stood for (frmImageSet.pbThumb1/2,
+        ' frmImageThumb.pdMount).
+        mintGazouFlg = giGazouMode
+
+        ' The parent table of the facility's work type, which UpdImage copies route and offices from.
+        For i = 0 To giOyaTableSu - 1
+            If gsOyaKousyuName(i) = gtImgSel.tKosh Then
+                mstrOyaTblName = gsOyaTableName(i)
+                lblKoushu.Text = gsOyaKousyu(i)
+            End If
+        Next i
+        txtShisetuName.Text = gtImgSel.tName
+
+        '---図面種別・工事区分をコードマスタから---------------------------------
+        If pPrOpenDB() Then
+            Call SetCmbList(cmbZumen, "図面種別Ｃ")
+            Call SetCmbList(cmbDataKbn(0), "工事区分Ｃ")
+            Call pPrCloseDB()
+        End If
+
+        ' The layouts pbRun_Click composes, by SelectedIndex; item 0 is "not chosen".
+        cmbPattern.Items.Clear()
+        If mintGazouFlg = 2 Then
+            cmbPattern.Items.AddRange(New Object() {"", "1枚", "2枚（左右）", "3枚（上1・下2）", "3枚（上2・下1）", "4枚", "1枚（元画像のまま）"})
+        Else
+            cmbPattern.Items.AddRange(New Object() {"", "1枚（元画像のまま）", "2枚（上下）", "2枚（左右）"})
+        End If
+        cmbPattern.SelectedIndex = 0
+
+        Call InitThumb()
+        Call SetThumb()
+
+        Call TitleBer(Me, False)
+    End Sub
+    Private Sub frmImageMount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        ' KeyPreview is on, so the F1 that cbHelp_Click sends arrives here.
+        If e.KeyCode = System.Windows.Forms.Keys.F1 Then
+            Help.ShowHelp(New Control, My.Application.Info.DirectoryPath & "\OPHelp_C.chm", HelpNavigator.TopicId, "14004")
+        End If
+    End Sub
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+        '戻る
+        Me.Close()
+    End Sub
+    Private Sub cmbPattern_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbPattern.SelectedIndexChanged
+        ' Slots 0 to n-1 take the layout's n images in pbRun_Click's order, and the captions shown are
+        ' the ones pbRun_Click draws for it (photos only). ChkInputKomoku asks an image of each slot
+        ' shown.
+        Dim intImages() As Short
+        Dim intComments() As Short
+        Dim i As Short
+        If mintGazouFlg = 2 Then
+            intImages = New Short() {0, 1, 2, 3, 3, 4, 1}
+            intComments = New Short() {0, 2, 4, 3, 3, 4, 0}
+        Else
+            intImages = New Short() {0, 1, 2, 2}
+            intComments = New Short() {0, 0, 0, 0}
+        End If
+        If cmbPattern.SelectedIndex < 0 Then Exit Sub
+        For i = 0 To 3
+            ImgGazou(i).Visible = (i < intImages(cmbPattern.SelectedIndex))
+            txtComment(i).Visible = (i < intComments(cmbPattern.SelectedIndex))
+        Next i
+    End Sub
+    Private Sub ImgGazou_Progress(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7Lib._IImageKitEvents_ProgressEvent) Handles ImgGazou.Progress
+        Dim Index As Short = ImgGazou.GetIndex(eventSender)
+        ' A slot reports the image dropped on it: its drop note goes, and the first slot's file is
+        ' the one the single-image layouts save as it is (ImgWork2 in pbRun_Click).
+        lblNotes(Index).Visible = (ImgGazou(Index).ImageHandle = 0)
+        If Index = 0 Then
+            ImgWork2.File.FileName = ImgGazou(0).File.FileName
+        End If
+    End Sub
+    Private Sub ImgGazou_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ImgGazou.DblClick
+        Dim Index As Short = ImgGazou.GetIndex(eventSender)
+        If ImgGazou(Index).ImageHandle <> 0 Then
+            Call ShowFile(ImgGazou(Index).File.FileName)
+        End If
+    End Sub
+    Private Sub ImgOrgThumb_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ImgOrgThumb.DblClick
+        Call ShowFile(mstrOrgPath & "\" & mstrOrgName)
+    End Sub
+    Private Sub ImgImgThumb_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ImgImgThumb.DblClick
+        Call ShowFile(mstrImgPath & "\" & mstrImgName)
+    End Sub
+    '画像ファイルを関連付けられたアプリケーションで開く
+    Private Sub ShowFile(ByVal strFile As String)
+        Dim FSO As New Scripting.FileSystemObject
+        If FSO.FileExists(strFile) Then
+            Call WinApi.ShellExecuteA(Me.Handle.ToInt32, "Open", strFile, "", "", 1)
+        End If
+    End Sub
+    Private Sub ImgThumb_StartLoadFile(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_StartLoadFileEvent) Handles ImgOrgThumb.StartLoadFile, ImgImgThumb.StartLoadFile
+        ProgBar.Value = 50
+        ProgBar.Visible = True
+        Application.DoEvents()
+    End Sub
+    Private Sub ImgThumb_EndLoadFile(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_EndLoadFileEvent) Handles ImgOrgThumb.EndLoadFile, ImgImgThumb.EndLoadFile
+        ProgBar.Value = 100
+        Application.DoEvents()
+        ProgBar.Visible = False
+    End Sub
+    Private Sub ImgOrgThumb_SelectFile(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_SelectFileEvent) Handles ImgOrgThumb.SelectFile
+        If eventArgs.imageNumber <= 0 Then
+            Call ImgOrgThumb.DeSelectImage(mintOrgNumber)
+        End If
+        mstrOrgPath = eventArgs.pathName
+        mstrOrgName = eventArgs.fileName
+        mintOrgNumber = eventArgs.imageNumber
+    End Sub
+    Private Sub ImgImgThumb_SelectFile(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_SelectFileEvent) Handles ImgImgThumb.SelectFile
+        If eventArgs.imageNumber <= 0 Then
+            Call ImgImgThumb.DeSelectImage(mintImgNumber)
+        End If
+        mstrImgPath = eventArgs.pathName
+        mstrImgName = eventArgs.fileName
+        mintImgNumber = eventArgs.imageNumber
+    End Sub
+    Private Sub ImgOrgThumb_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_KeyDownEvent) Handles ImgOrgThumb.KeyDownEvent
+        Call ThumbKeyDown(ImgOrgThumb, mstrOrgPath, mstrOrgName, mintOrgNumber, eventArgs.keyCode)
+    End Sub
+    Private Sub ImgImgThumb_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxIMAGEKIT7THUMBLib._IImageKitThumbEvents_KeyDownEvent) Handles ImgImgThumb.KeyDownEvent
+        Call ThumbKeyDown(ImgImgThumb, mstrImgPath, mstrImgName, mintImgNumber, eventArgs.keyCode)
+    End Sub
+    ' 46 (Delete) takes the selected thumbnail off the list (the file stays); the arrows move the
+    ' selection over the two columns. Nothing happens while none is selected.
+    Private Sub ThumbKeyDown(ByRef ctlThumb As AxIMAGEKIT7THUMBLib.AxImageKitThumb,
+                             ByRef strFilePath As String,
+                             ByRef strFileName As String,
+                             ByRef intImgNumber As Short,
+                             ByVal intKeyCode As Short)
+        If intImgNumber <= 0 Then Exit Sub
+        Select Case intKeyCode
+            Case 46
+                Call DelImgThumb(ctlThumb, strFilePath, strFileName, intImgNumber)
+                Exit Sub
+            Case 38
+                intImgNumber = intImgNumber - 2
+            Case 40
+                intImgNumber = intImgNumber + 2
+            Case 37
+                intImgNumber = intImgNumber - 1
+            Case 39
+                intImgNumber = intImgNumber + 1
+        End Select
+        ctlThumb.SelectImage(intImgNumber)
     End Sub
 
 End Class
