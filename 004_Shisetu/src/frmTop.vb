@@ -52,8 +52,13 @@ Friend Class frmTop
         frmDataCheckDisp.Show()
     End Sub
 
+    ' frmIchiSet works on the 工事 in gsKoji_no(0): the selected one while it is open, the first
+    ' checked one again afterwards.
     Private Sub cbIchiSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbIchiSet.Click
+        Dim sChecked As String = gsKoji_no(0)
+        gsKoji_no(0) = gsKojiArray(1)
         frmIchiSet.ShowDialog()
+        gsKoji_no(0) = sChecked
     End Sub
 
     Private Sub cbDataOut_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDataOut.Click
