@@ -4,10 +4,23 @@ Namespace Scripting
 
     Friend Module FsoPaths
 
-        ''' <summary>The path with "\" read as the local separator.</summary>
+        ''' <summary>
+        ''' The path with "\" read as the local separator. Names are matched regardless of case, as
+        ''' on Windows: a part that is not there as written is taken in the case it has on disk.
+        ''' </summary>
         Friend Function Local(ByVal Path As String) As String
-            If Global.System.IO.Path.DirectorySeparatorChar = "/"c Then Return Path.Replace("\"c, "/"c)
-            Return Path
+            If Global.System.IO.Path.DirectorySeparatorChar <> "/"c Then Return Path
+            Dim p As String = Path.Replace("\"c, "/"c)
+            Dim dir As String = Global.System.IO.Path.GetDirectoryName(p)
+            Dim name As String = Global.System.IO.Path.GetFileName(p)
+            If String.IsNullOrEmpty(dir) OrElse name = "" OrElse Global.System.IO.File.Exists(p) OrElse Global.System.IO.Directory.Exists(p) Then Return p
+            dir = Local(dir)
+            If Global.System.IO.Directory.Exists(dir) Then
+                For Each e As String In Global.System.IO.Directory.EnumerateFileSystemEntries(dir)
+                    If String.Equals(Global.System.IO.Path.GetFileName(e), name, StringComparison.OrdinalIgnoreCase) Then Return e
+                Next
+            End If
+            Return Global.System.IO.Path.Combine(dir, name)
         End Function
 
         ''' <summary>The full local path without a trailing separator (but for a root).</summary>
