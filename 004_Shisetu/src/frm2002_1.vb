@@ -11,6 +11,8 @@ Friend Class frm2002_1
     Private ReadOnly msKey() As String = {"路線", "現旧区分Ｃ", "整理番号１"}
 
     Private Sub frm2002_1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Mono keeps the result of a dialog's last showing: this one starts without a result.
+        Me.DialogResult = System.Windows.Forms.DialogResult.None
         '----- 前回のウィンドウ位置を復元する -----
         If Not (frm2002_1W_1 = 0) And Not (frm2002_1H_1 = 0) Then
             Me.Width = Microsoft.VisualBasic.Compatibility.VB6.TwipsToPixelsX(frm2002_1W_1)

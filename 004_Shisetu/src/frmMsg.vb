@@ -7,7 +7,13 @@ Option Explicit On
 Friend Class frmMsg
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmMsg_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    ' Shown comes once in a form's life and a closed dialog is only hidden, so the read is posted
+    ' each time the dialog shows; it then runs inside the dialog's own loop.
+    Private Sub frmMsg_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Me.Visible Then Me.BeginInvoke(New System.Windows.Forms.MethodInvoker(AddressOf mRead))
+    End Sub
+
+    Private Sub mRead()
         Dim lRet As Integer
         Dim i As Integer
         Dim sDir As String
@@ -43,6 +49,7 @@ Friend Class frmMsg
         If lRet = -1 Then
             MsgBox("既存データの読み込みでエラーが発生しました。", MsgBoxStyle.Critical, "既存データ読込")
         End If
-        Me.Close()
+        ' Not Close: Mono ignores it while the dialog that opened this one is still the active form.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 End Class

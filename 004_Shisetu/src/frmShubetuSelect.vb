@@ -95,7 +95,7 @@ Friend Class frmShubetuSelect
 
                 If PFlgKizonData = 0 Then Exit Sub
 
-                For lCnt = 1 To DataGridView1.RowCount - 1
+                For lCnt = 0 To DataGridView1.RowCount - 1
 
                     ' Reset for each row, because the folder check below can clear it for the
                     ' previous row.
