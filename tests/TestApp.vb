@@ -19,7 +19,10 @@ Public Module TestApp
         If iniEdit IsNot Nothing Then iniEdit(ini)
         Environment.SetEnvironmentVariable("SHISETU_WINDIR", dir)
 
-        ' What an earlier test left in the program's globals.
+        ' What an earlier test left open or in the program's globals.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
         Array.Clear(gsKojiArray, 0, gsKojiArray.Length)
         Array.Clear(gsOrgArray, 0, gsOrgArray.Length)
         giChkCnt = 0
