@@ -162,8 +162,6 @@ Public Class FacilityEntryTests
                 End If
             End Sub
         DirectCast(list, frmShisetuSelect).cbTuika.PerformClick()
-        ' The list shows itself again; the user closes it.
-        list.Close()
     End Sub
 
     ''' <summary>In the list of 橋梁径間: a span is entered, then a second one from the first.</summary>
@@ -185,12 +183,10 @@ Public Class FacilityEntryTests
                                                            s.Close()
                                                        End Sub
                         DirectCast(l, frmShisetuSelect).cbTuika.PerformClick()
-                        l.Close()
                     End Sub
                 e.cbBack.PerformClick()
             End Sub
         DirectCast(list, frmShisetuSelect).cbTuika.PerformClick()
-        list.Close()
     End Sub
 
     <Fact>
@@ -291,5 +287,55 @@ Public Class FacilityEntryTests
         e.cbDataSave.PerformClick()
         e.Close()
         Assert.Equal("日本橋|120.5|8.25", TestApp.Sql(dir & Facility, "SELECT 名称 || '|' || 橋長 || '|' || 幅員 FROM D010橋梁").Fields(0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub BackFromAPartAddedUnderAModifiedBridgeLeadsThroughTheListsToTheKoujiList()
+        Dim dir As String = Koji()
+        TestApp.Sql(dir & Facility, Bridge("20240001", "NULL"))
+        Dim left As Integer = 0
+        ' The bridges' list: the bridge opened with 修正; its 橋梁上部工 button lists the parts.
+        Ui.Handlers("frmShisetuSelect") =
+            Sub(l)
+                Ui.ClickCell(DirectCast(l, frmShisetuSelect).DataGridView1, 1, 0)
+                Ui.Handlers("frmShisetuSet2") =
+                    Sub(b)
+                        ' The parts' list: データ読込 enters a part; its 戻る saves it and lists the parts again.
+                        Ui.Handlers("frmShisetuSelect") =
+                            Sub(p)
+                                Ui.Handlers("frmShisetuSet2") =
+                                    Sub(part)
+                                        Enter(DirectCast(part, frmShisetuSet2).spShubetuSakusei, "構造体番号", "1")
+                                        ' 戻る from the parts goes up to the bridge, whose 戻る lists the bridges: 戻る there ends.
+                                        Ui.Handlers("frmShisetuSelect") =
+                                            Sub(p2)
+                                                Ui.Handlers("frmShisetuSet2") =
+                                                    Sub(b2)
+                                                        Ui.Handlers("frmShisetuSelect") =
+                                                            Sub(l2)
+                                                                ' A list shown after this one was left behind.
+                                                                Ui.Handlers("frmShisetuSelect") = Sub(x)
+                                                                                                       left += 1
+                                                                                                       x.Close()
+                                                                                                   End Sub
+                                                                DirectCast(l2, frmShisetuSelect).cbBack.PerformClick()
+                                                            End Sub
+                                                        DirectCast(b2, frmShisetuSet2).cbBack.PerformClick()
+                                                    End Sub
+                                                DirectCast(p2, frmShisetuSelect).cbBack.PerformClick()
+                                            End Sub
+                                        DirectCast(part, frmShisetuSet2).cbBack.PerformClick()
+                                    End Sub
+                                DirectCast(p, frmShisetuSelect).cbTuika.PerformClick()
+                            End Sub
+                        Ui.ClickCell(DirectCast(b, frmShisetuSet2).spKo_Mago, 0, 0)
+                    End Sub
+                DirectCast(l, frmShisetuSelect).cbShuusei.PerformClick()
+            End Sub
+        MyProject.Forms.frmMain.cbShisetu.PerformClick()
+
+        Assert.Equal("0001|1", TestApp.Sql(dir & Facility, "SELECT 整理番号２ || '|' || 構造体番号 FROM D015橋梁上部工").Fields(0).Value)
+        Assert.Equal(0, left)
+        Assert.True(MyProject.Forms.frmMain.Enabled)
     End Sub
 End Class

@@ -341,4 +341,37 @@ Public Class ImageTests
         Assert.StartsWith("'MAP1.PDF'の位置図情報を", Ui.Messages(1))
         Finish(top)
     End Sub
+
+    <Fact>
+    Public Sub ImageSetFromTheEntryScreenRegistersUnderItsKoujiAndReturnsToIt()
+        Dim dir As String = TestApp.Init()
+        Facility(dir)
+        TestApp.Startup(dir)
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Ui.ClickCell(main.DataGridView1, 1, 0)
+        ' B001 in its entry screen, as 修正 opens it.
+        giOyaKoFlg = 0
+        giOyaPos = 0
+        giShisetu = 1
+        gtypeSisetuKey.kojiNo = "K001"
+        gtypeSisetuKey.FuzuNo = "B001"
+        gtypeSisetuKey.Seri1 = "20240001"
+        Assert.True(GetKoTableName())
+        Dim entry As frmShisetuSet2 = MyProject.Forms.frmShisetuSet2
+        entry.Show()
+        Ui.Handlers("frmImageSet") = Sub(f)
+                                         Dim s As frmImageSet = DirectCast(f, frmImageSet)
+                                         Assert.Equal("第一橋", s.tbShisetuName.Text)
+                                         Pick(s.DataGridView1, 2, 0, Picture(dir, "DRAW1.JPG", Drawing.Color.Black))
+                                         s.pbSet.PerformClick()
+                                     End Sub
+        entry.cbImgSet.PerformClick()
+
+        Assert.Equal("K001|D010|B001|20240001|1|DRAW1.JPG", Rows(dir, "SELECT * FROM IMAGE"))
+        Assert.True(File.Exists(dir & "/TEMP/K001/D010/B001202400011/DRAW1.JPG"))
+        Assert.True(entry.Visible)
+        entry.Dispose()
+        main.Close()
+    End Sub
 End Class

@@ -61,4 +61,23 @@ Public Class KoujiTests
         Assert.Contains("工事名のデータが大きすぎます。", Ui.Messages.Last())
         main.Close()
     End Sub
+
+    <Fact>
+    Public Sub ATickCountsFromTheClickThatMakesIt()
+        Dim dir As String = TestApp.Init()
+        TestApp.Startup(dir)
+        TestApp.Sql(dir & "\施設情報.mdb", "INSERT INTO KOJI (工事名称, 工事番号, 工事年度) VALUES ('工事', 'K001', '2024')")
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        ' A click on the check box of the first row, as the mouse makes it.
+        Dim box As Drawing.Rectangle = main.DataGridView1.GetCellDisplayRectangle(0, 0, False)
+        Dim at As New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0)
+        For Each tick As Integer In {1, 0}
+            For Each m As String In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+                GetType(DataGridView).GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.DataGridView1, {at})
+            Next
+            Assert.Equal(tick, giChkCnt)
+        Next
+        main.Close()
+    End Sub
 End Class

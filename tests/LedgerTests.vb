@@ -239,4 +239,64 @@ Public Class LedgerTests
         Dim rs As DAO.Recordset = TestApp.Sql(dir & "\施設情報.mdb", "SELECT 名称, 幅員 FROM D010橋梁 WHERE 整理番号１ = '20240001'")
         Assert.Equal({"新日本橋", "27.25"}, {rs.Fields(0).Value, Convert.ToString(rs.Fields(1).Value)})
     End Sub
+
+    <Fact>
+    Public Sub OutputFromTheEntryScreensWritesTheirBridgeAndReturnsToThem()
+        Dim dir As String = Setup()
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Ui.ClickCell(main.DataGridView1, 1, 0)
+        Dim stayed As Boolean = False
+        ' 実行 in the folder dialog; it closes itself after the output.
+        Dim run As Action(Of Form) = Sub(f)
+                                         DirectCast(f, frmDaichouOut).pbRun.PerformClick()
+                                         stayed = stayed Or f.Visible
+                                         If f.Visible Then f.Close()
+                                     End Sub
+        ' The second bridge in its entry screen (it has tables below it).
+        giOyaKoFlg = 0
+        giOyaPos = 0
+        giShisetu = 1
+        gtypeSisetuKey.kojiNo = "K001"
+        gtypeSisetuKey.FuzuNo = ""
+        gtypeSisetuKey.Seri1 = "20240002"
+        Assert.True(GetKoTableName())
+        Dim bridge As frmShisetuSet2 = MyProject.Forms.frmShisetuSet2
+        bridge.Show()
+        Ui.Handlers("frmDaichouOut") = run
+        bridge.cbDaichoOut.PerformClick()
+        Assert.Equal({"CODE.xls", "D010橋梁20240002.XLS", "DIALOG.xls"}, Directory.GetFiles(dir & "/out").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+
+        ' A span of the first bridge in its entry screen (no tables below it).
+        File.Delete(dir & "/out/D010橋梁20240002.XLS")
+        giOyaKoFlg = 2
+        gtypeSisetuKey.FuzuNo = "A01"
+        gtypeSisetuKey.Seri1 = "20240001"
+        gtypeSisetuKey.Seri2 = "0001"
+        gtypeSisetuKey.Seri3 = "0001"
+        giKoPos = 0
+        pGetMagoTableName()
+        giMagoPos = 0
+        Dim span As frmShisetuSet = MyProject.Forms.frmShisetuSet
+        span.Show()
+        Ui.Handlers("frmDaichouOut") = run
+        span.cbDaichoOut.PerformClick()
+        Assert.Equal({"CODE.xls", "D010橋梁20240001.XLS", "DIALOG.xls"}, Directory.GetFiles(dir & "/out").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+
+        Assert.Equal({"道路台帳の出力が正常に終了しました。", "道路台帳の出力が正常に終了しました。"}, Ui.Messages)
+        ' Back on the entry screen, the only one open; the folder dialog opened again to read shows no progress.
+        Assert.False(stayed)
+        Assert.Single(Application.OpenForms.OfType(Of frmShisetuSet)())
+        Dim progress As Boolean = True
+        Ui.Handlers("frmDaichouOut") = Sub(f)
+                                           progress = DirectCast(f, frmDaichouOut).pnlProgressbar1.Visible
+                                           f.Close()
+                                       End Sub
+        Ui.Handlers("frmShisetuSelect") = Sub(f) f.Close()
+        bridge.cbDaichoSave.PerformClick()
+        Assert.False(progress)
+        span.Dispose()
+        MyProject.Forms.frmDaichouOut.Dispose()
+        main.Close()
+    End Sub
 End Class

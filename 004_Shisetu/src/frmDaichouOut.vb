@@ -146,10 +146,10 @@ Friend Class frmDaichouOut
                     End If
                     frmDaichouIn.Dispose()
                 Case 4
-                    frmShisetuSet.ShowDialog()
                 Case 6
             End Select
 
+            pnlProgressbar1.Visible = False
             Me.Close()
 
             Exit Sub

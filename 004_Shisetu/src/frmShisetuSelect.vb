@@ -171,7 +171,7 @@ Friend Class frmShisetuSelect
 					gtypeSisetuKey.Seri3 = ConvStr(DataGridView1(DataGridView1.ColumnCount - 1, row).Value)
 				End If
 
-				Me.Hide()
+				Me.Close()
 				If (giOyaKoFlg = 0 And giKoTableSu > 0) Or (giOyaKoFlg = 1 And giMagoTableSu > 0) Then
 					frmShisetuSet2.ShowDialog()
 				Else
@@ -201,22 +201,19 @@ Friend Class frmShisetuSelect
 		ElseIf giOyaKoFlg = 1 Then
 			giTurokuKoFlg = 0
 			Call pGetMagoTableName()
-			' Without detail tables the child is entered in frmShisetuSet. That form is shown
-			' modelessly, so Me.Show runs at once.
+			' Without detail tables the child is entered in frmShisetuSet. The entry screen's 戻る
+			' opens this list again, as after 修正.
 			If giMagoTableSu = 0 Then
-				Me.Hide()
-				frmShisetuSet.Show()
-				Me.Show()
+				Me.Close()
+				frmShisetuSet.ShowDialog()
 			Else
-				Me.Hide()
+				Me.Close()
 				frmShisetuSet2.ShowDialog()
-				Me.Show()
 			End If
 
 		ElseIf giOyaKoFlg = 2 Then
-			Me.Hide()
+			Me.Close()
 			frmShisetuSet.ShowDialog()
-			Me.Show()
 		End If
 	End Sub
 

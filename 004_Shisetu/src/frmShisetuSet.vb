@@ -73,18 +73,18 @@ Friend Class frmShisetuSet
             End If
         End If
 
-        ' Each array is cleared and sized 0..1. Only index 1 is filled with the current facility.
+        ' Each array is cleared and holds the current facility alone, at index 0.
         gstrSisetu = Nothing
         gstrHuzuNo = Nothing
         gstrSeiriNo1 = Nothing
 
-        ReDim gstrSisetu(1)
-        ReDim gstrHuzuNo(1)
-        ReDim gstrSeiriNo1(1)
+        ReDim gstrSisetu(0)
+        ReDim gstrHuzuNo(0)
+        ReDim gstrSeiriNo1(0)
 
-        gstrSisetu(1) = gsOyaKousyu(giOyaPos)
-        gstrHuzuNo(1) = gtypeSisetuKey.FuzuNo
-        gstrSeiriNo1(1) = gtypeSisetuKey.Seri1
+        gstrSisetu(0) = gsOyaKousyu(giOyaPos)
+        gstrHuzuNo(0) = gtypeSisetuKey.FuzuNo
+        gstrSeiriNo1(0) = gtypeSisetuKey.Seri1
         ' 4 is set for output here, and 3 for import in cbDaichoSave_Click.
         gintInputDaichoFlg = 4
         frmDaichouOut.ShowDialog()
@@ -317,8 +317,9 @@ ERROR_Renamed:
             Next i
         End With
         gintRtnImgFlg = 2
-        Me.Close()
+        Me.Hide()
         frmImageSet.ShowDialog()
+        Me.Show()
     End Sub
     Private Sub cmdRet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRet.Click
         Dim i As Short

@@ -104,19 +104,19 @@ Friend Class frmShisetuSet2
         End If
 
 
-        ' Each array is rebuilt with bounds 0 to 1 and only index 1 is filled, so the output form
-        ' gets exactly one facility.
+        ' Each array is rebuilt with the one facility at index 0, so the output form gets exactly
+        ' one facility.
         gstrSisetu = Nothing
         gstrHuzuNo = Nothing
         gstrSeiriNo1 = Nothing
 
-        ReDim gstrSisetu(1)
-        ReDim gstrHuzuNo(1)
-        ReDim gstrSeiriNo1(1)
+        ReDim gstrSisetu(0)
+        ReDim gstrHuzuNo(0)
+        ReDim gstrSeiriNo1(0)
 
-        gstrSisetu(1) = gsOyaKousyu(giOyaPos)
-        gstrHuzuNo(1) = gtypeSisetuKey.FuzuNo
-        gstrSeiriNo1(1) = gtypeSisetuKey.Seri1
+        gstrSisetu(0) = gsOyaKousyu(giOyaPos)
+        gstrHuzuNo(0) = gtypeSisetuKey.FuzuNo
+        gstrSeiriNo1(0) = gtypeSisetuKey.Seri1
 
         ' The output and import buttons share frmDaichouOut. This value is 6 here and 5 in
         ' cbDaichoSave.
@@ -499,8 +499,9 @@ Err_PrintPreView:
 
             ' The image form is opened with this return flag.
             gintRtnImgFlg = 3
-            Me.Close()
+            Me.Hide()
             frmImageSet.ShowDialog()
+            Me.Show()
         End If
 
         Exit Sub
