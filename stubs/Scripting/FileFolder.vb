@@ -50,17 +50,16 @@ Namespace Scripting
         End Sub
     End Class
 
-    ''' <summary>The files of a folder, in name order.</summary>
-    Public Class Files
+    ''' <summary>The entries of a folder, in name order: its files or its subfolders.</summary>
+    Public MustInherit Class Entries(Of T)
         Implements IEnumerable
 
-        Private ReadOnly m_Items As New List(Of File)
+        Private ReadOnly m_Items As New List(Of T)
 
-        Friend Sub New(ByVal FolderPath As String)
-            Dim names() As String = Global.System.IO.Directory.GetFiles(FolderPath)
+        Friend Sub New(ByVal names() As String, ByVal make As Func(Of String, T))
             Array.Sort(names, StringComparer.OrdinalIgnoreCase)
             For Each n As String In names
-                m_Items.Add(New File(n))
+                m_Items.Add(make(n))
             Next
         End Sub
 
@@ -73,6 +72,14 @@ Namespace Scripting
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return m_Items.GetEnumerator()
         End Function
+    End Class
+
+    Public Class Files
+        Inherits Entries(Of File)
+
+        Friend Sub New(ByVal FolderPath As String)
+            MyBase.New(Global.System.IO.Directory.GetFiles(FolderPath), Function(n) New File(n))
+        End Sub
     End Class
 
     Public Class Folder
@@ -132,29 +139,12 @@ Namespace Scripting
         End Sub
     End Class
 
-    ''' <summary>The subfolders of a folder, in name order.</summary>
     Public Class Folders
-        Implements IEnumerable
-
-        Private ReadOnly m_Items As New List(Of Folder)
+        Inherits Entries(Of Folder)
 
         Friend Sub New(ByVal FolderPath As String)
-            Dim names() As String = Global.System.IO.Directory.GetDirectories(FolderPath)
-            Array.Sort(names, StringComparer.OrdinalIgnoreCase)
-            For Each n As String In names
-                m_Items.Add(New Folder(n))
-            Next
+            MyBase.New(Global.System.IO.Directory.GetDirectories(FolderPath), Function(n) New Folder(n))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_Items.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Items.GetEnumerator()
-        End Function
     End Class
 
     Public Class Drive
