@@ -133,14 +133,20 @@ Public Class DataCheckTests
                                        Next
                                        c.Close()
                                    End Sub
+        ' 第一橋 has two 上部工, the second with a 工事区分Ｃ off its list.
+        For Each part As String In {"'0001','1','2'", "'0002','2','7'"}
+            TestApp.Sql(dir & "\施設情報.mdb", "INSERT INTO D015橋梁上部工 VALUES ('K100','D010','0001','1','20240001','現道','B-1'," & part & ",'改良','鋼アーチ',2,'03','関東地方整備局','12','東京国道事務所','05','品川出張所','2024-04-01','2024-04-02',NULL)")
+        Next
+        ' The bridges' tick ticks their parts too.
         Dim f As frmDataCheckDisp = Open()
         Run(f, dir, DialogResult.Yes)
 
-        Assert.Equal({"D010 橋梁 1 0 1 0"}, rows)
+        Assert.Equal({"D010 橋梁 1 0 1 0", "D015 橋梁 0 1 0 0"}, rows)
         Assert.EndsWith("/out\Error.csv", label)
         Assert.Equal({Day,
                       "D010橋梁,'???00011?20240002S',未入力エラー,名称",
-                      "D010橋梁,'???00011?20240003S',桁数エラー,橋長"},
+                      "D010橋梁,'???00011?20240003S',桁数エラー,橋長",
+                      "D015橋梁上部工,'???00011?202400010002',オフコードエラー,工事区分Ｃ"},
                      File.ReadAllLines(dir & "/out/Error.csv"))
         Assert.Empty(Directory.GetFiles(dir & "/out", "*.XLS"))
         Assert.Equal(Day & " 1", Koshu(dir))
@@ -148,6 +154,7 @@ Public Class DataCheckTests
         ' Mended, and checked again keeping the old logs (No).
         TestApp.Sql(dir & "\施設情報.mdb", "UPDATE D010橋梁 SET 名称 = '第二橋' WHERE 整理番号１ = '20240002'")
         TestApp.Sql(dir & "\施設情報.mdb", "UPDATE D010橋梁 SET 橋長 = 45.5 WHERE 整理番号１ = '20240003'")
+        TestApp.Sql(dir & "\施設情報.mdb", "UPDATE D015橋梁上部工 SET 工事区分Ｃ = '2'")
         Ui.Handlers("frmChkDlg") = Sub(d)
                                        rows.Add("shown")
                                        d.Close()
@@ -156,8 +163,8 @@ Public Class DataCheckTests
         Run(f, dir, DialogResult.No)
 
         Assert.Equal("指定された工種にエラーはありませんでした。", Ui.Messages.Last())
-        Assert.Single(rows)
-        Assert.Equal(3, File.ReadAllLines(dir & "/out/Error.csv").Length)
+        Assert.DoesNotContain("shown", rows)
+        Assert.Equal(4, File.ReadAllLines(dir & "/out/Error.csv").Length)
         Assert.Equal(Day & " 0", Koshu(dir))
         f.Close()
         MyProject.Forms.frmMain.Close()

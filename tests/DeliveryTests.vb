@@ -1,32 +1,37 @@
 Public Class DeliveryTests
+    Private Const Office As String = ",'03','関東地方整備局','12','東京国道事務所','05','品川出張所','2024-04-01','2024-04-02'"
     Private Shared ReadOnly Sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding(932)
 
     ''' <summary>
-    ''' A 工事 with two 橋梁, the first with a 上部工, two 径間 and a drawing record, two drawings and two
-    ''' photos, and a location map, as the entry and image screens leave them; then the 工事 selected
-    ''' and checked in the 工事 list. The delivery templates lie in the application folder.
+    ''' 工事 K001 as the entry and image screens leave it: two 橋梁, the first with a 上部工, its two
+    ''' 径間, two 図面類 rows, two drawings and two photos (IMAGE rows, files in TEMP), the second 新設
+    ''' with a 上部工 and its 径間; a location map. K002 is another 工事 (the one the import reads
+    ''' into). K001 is selected and ticked in the 工事 list. The delivery templates lie in the
+    ''' application folder.
     ''' </summary>
-    Private Shared Function Setup(Optional ByVal iniEdit As Action(Of IniAccess) = Nothing) As String
+    Friend Shared Function Setup(Optional ByVal iniEdit As Action(Of IniAccess) = Nothing) As String
         Dim dir As String = TestApp.Init(iniEdit)
         For Each f As String In Directory.GetFiles(Bin, "*.XML").Concat(Directory.GetFiles(Bin, "*.DTD"))
             File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
         Next
         TestApp.Startup(dir)
-        Dim db As String = dir & "\施設情報.mdb"
-        Dim office As String = ",'03','関東地方整備局','12','東京国道事務所','05','品川出張所','2024-04-01','2024-04-02'"
         For Each s As String In {
             "INSERT INTO KOJI VALUES ('国道1号橋梁補修工事','K001','2024','関東地方整備局','道路建設株式会社','山田太郎','03-1234-5678','供用','2025','3','佐藤一郎','鈴木次郎','03-1234-5678','03-1234-5679','info@example.jp','東京国道事務所','高橋三郎','田中四郎','伊藤五郎','20240401','20250331','2024-04-01',NULL)",
-            "INSERT INTO D010橋梁 VALUES ('K001','D010','0001','1','20240001','現道','B-1','2','改良','日本橋','13102','中央区',12.3,45,49.5,27.0,1911,'重要文化財'" & office & ",'0',NULL,NULL)",
-            "INSERT INTO D010橋梁 VALUES ('K001','D010','0001','1','20240002','現道','B-2','1','新設','京橋','13102','中央区',13.1,10,20.0,12.5,2024,'新設橋'" & office & ",'0',NULL,NULL)",
-            "INSERT INTO D015橋梁上部工 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','1','2','改良','鋼アーチ',2" & office & ",NULL)",
-            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0001','1','1','1',24.7,'2','改良'" & office & ")",
-            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0002','1','2','2',24.8,'2','改良'" & office & ")",
-            "INSERT INTO D01A橋梁図面類 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','2','改良','401','一般図','日本橋一般図','日本橋','1','202404','A3','zu1.jpg','電子'" & office & ",NULL)",
+            "INSERT INTO KOJI (工事名称, 工事番号, 工事年度, 供用未供用) VALUES ('取込先工事','K002','2025','未供用')",
+            "INSERT INTO D010橋梁 VALUES ('K001','D010','0001','1','20240001','現道','B-1','2','改良','日本橋','13102','中央区',12.3,45,49.5,27.0,1911,'重要文化財'" & Office & ",'0',NULL,NULL)",
+            "INSERT INTO D010橋梁 VALUES ('K001','D010','0015','1','20240002','現道','B-2','1','新設','京橋','13102','中央区',13.1,10,20.0,12.5,2024,'新設橋'" & Office & ",'0',NULL,NULL)",
+            "INSERT INTO D015橋梁上部工 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','1','2','改良','鋼アーチ',2" & Office & ",NULL)",
+            "INSERT INTO D015橋梁上部工 VALUES ('K001','D010','0015','1','20240002','現道','B-2','0001','1','1','新設','PC桁',1" & Office & ",NULL)",
+            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0001','1','1','1',24.7,'2','改良'" & Office & ")",
+            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0002','1','2','2',24.8,'2','改良'" & Office & ")",
+            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0015','1','20240002','現道','B-2','0001','0001','1','1','1',20.0,'1','新設'" & Office & ")",
+            "INSERT INTO D01A橋梁図面類 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','2','改良','401','一般図','日本橋一般図','日本橋','1','202404','A3','zu1.jpg','電子'" & Office & ",NULL)",
+            "INSERT INTO D01A橋梁図面類 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0002','2','改良','435','写真','日本橋全景','日本橋','2','202404','A4','ph1.jpg','電子'" & Office & ",NULL)",
             "INSERT INTO IMAGE VALUES ('K001',NULL,NULL,'1',3,'ichizu.pdf')"}
-            TestApp.Sql(db, s)
+            TestApp.Sql(dir & "\施設情報.mdb", s)
         Next
         For Each img As String In {"1zu1.jpg", "1zu2.jpg", "2ph1.jpg", "2ph2.jpg"}
-            TestApp.Sql(db, "INSERT INTO IMAGE VALUES ('K001','D010','B-1','20240001'," & img(0) & ",'" & img.Substring(1) & "')")
+            TestApp.Sql(dir & "\施設情報.mdb", "INSERT INTO IMAGE VALUES ('K001','D010','B-1','20240001'," & img(0) & ",'" & img.Substring(1) & "')")
             Directory.CreateDirectory(dir & "/TEMP/K001/D010/B-120240001" & img(0))
             File.WriteAllText(dir & "/TEMP/K001/D010/B-120240001" & img(0) & "/" & img.Substring(1), img)
         Next
@@ -41,7 +46,7 @@ Public Class DeliveryTests
     End Function
 
     ''' <summary>An electronic-delivery folder of the 工事, as the delivery tool leaves it: its INDEX_C.XML.</summary>
-    Private Shared Function DeliveryFolder(ByVal dir As String) As String
+    Friend Shared Function DeliveryFolder(ByVal dir As String) As String
         Dim out As String = dir & "/deliv/K001"
         Directory.CreateDirectory(out)
         File.WriteAllText(out & "/INDEX_C.XML", File.ReadAllText(dir & "/INDEX_C05.XML", Sjis).Replace("<工事番号></", "<工事番号>K001</"), Sjis)
@@ -49,7 +54,7 @@ Public Class DeliveryTests
     End Function
 
     ''' <summary>frmDataOut opened on the folder; 工事情報 confirmed in frmKouji, then 出力実行.</summary>
-    Private Shared Sub Output(ByVal out As String, Optional ByVal checkResult As Action(Of frmDataOutCheck) = Nothing)
+    Friend Shared Sub Output(ByVal out As String, Optional ByVal checkResult As Action(Of frmDataOutCheck) = Nothing)
         Dim f As frmDataOut = MyProject.Forms.frmDataOut
         f.Show()
         f.dirWrite.Path = out
@@ -81,8 +86,8 @@ Public Class DeliveryTests
         Assert.Equal("KT,""国道1号橋梁補修工事"",""K001"",""2024"",""関東地方整備局"",""道路建設株式会社"",""山田太郎"",""03-1234-5678""", lines(0))
         Assert.StartsWith("DM,""橋梁"",""路線"",""現旧区分（コード）""", lines(1))
         Assert.Equal("DT,""橋梁"",""0001"",""1"",""20240001"",""現道"",""B-1"",""2"",""改良"",""日本橋"",""13102"",""中央区"",""12.3"",""45"",""49.5"",""27"",""1911"",""重要文化財""", lines(2))
-        Assert.Equal(2, lines.Count(Function(l) l.StartsWith("DT,""橋梁径間""")))
-        Assert.Equal(13, lines.Length)
+        Assert.Equal(3, lines.Count(Function(l) l.StartsWith("DT,""橋梁径間""")))
+        Assert.Equal(19, lines.Length)
         Assert.False(IsDBNull(TestApp.Sql(dir & "\施設情報.mdb", "SELECT ファイル出力日付 FROM KOJI").Fields(0).Value))
         Assert.Equal("データ出力が完了しました。", Ui.Messages.Last())
         f.Dispose()
@@ -92,6 +97,13 @@ Public Class DeliveryTests
     Public Sub XmlModeWritesIndexCsvPerTableImagesAndLocationMap()
         Dim dir As String = Setup()
         Dim out As String = DeliveryFolder(dir)
+        ' With K002 ticked as well the output is refused.
+        MyProject.Forms.frmMain.DataGridView1.Item(0, 1).Value = True
+        Output(out)
+        Assert.Equal("１工事のみ選択してください。", Ui.Messages.Last())
+        Assert.False(Directory.Exists(out & "/OTHRS"))
+        MyProject.Forms.frmMain.DataGridView1.Item(0, 1).Value = False
+        Ui.Messages.Clear()
         Dim summary As String = Nothing
         Output(out, Sub(c) summary = c.tbkekka.Text)
 

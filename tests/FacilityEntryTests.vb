@@ -282,6 +282,15 @@ Public Class FacilityEntryTests
             Assert.Equal(0L, TestApp.Sql(dir & Facility, "SELECT COUNT(*) FROM D010橋梁").Fields(0).Value)
             Enter(g, bad(0), bad(2))
         Next
+        ' A refused save keeps the input: saving again asks again rather than leaving the screen.
+        Enter(g, "橋長", "12a")
+        Ui.Messages.Clear()
+        Ui.Handlers("frmShisetuSelect") = Sub(s) s.Close()
+        e.cbDataSave.PerformClick()
+        e.cbDataSave.PerformClick()
+        Assert.Equal({"データを登録します。よろしいですか。", "道路施設情報データベースは更新されませんでした。",
+                      "データを登録します。よろしいですか。", "道路施設情報データベースは更新されませんでした。"}, Ui.Messages)
+        Assert.Equal("橋梁", e.tbShisetu.Text)
         ' A number typed wide passes, and is saved narrow.
         Enter(g, "橋長", "１２０.５")
         e.cbDataSave.PerformClick()

@@ -339,6 +339,17 @@ Public Class ImageTests
         Assert.Equal("K002", gsKoji_no(0))
         Assert.Equal(2, Ui.Messages.Count)
         Assert.StartsWith("'MAP1.PDF'の位置図情報を", Ui.Messages(1))
+
+        ' Reopened for K002, which has no maps, the list shows none of K001's.
+        Dim listed As String = "?"
+        Ui.ClickCell(MyProject.Forms.frmMain.DataGridView1, 1, 1)
+        Ui.Handlers("frmIchiSet") = Sub(f)
+                                        Dim s As frmIchiSet = DirectCast(f, frmIchiSet)
+                                        listed = String.Concat(s.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) ConvStr(r.Cells(1).Value)))
+                                        s.pbBack.PerformClick()
+                                    End Sub
+        top.cbIchiSet.PerformClick()
+        Assert.Equal("", listed)
         Finish(top)
     End Sub
 

@@ -1,62 +1,7 @@
 Public Class ImportTests
-    Private Const Office As String = ",'03','関東地方整備局','12','東京国道事務所','05','品川出張所','2024-04-01','2024-04-02'"
-
-    ''' <summary>
-    ''' 工事 K001 as the entry and image screens leave it: two 橋梁, the first with a 上部工, its two
-    ''' 径間 and a drawing and a photo (図面類 rows, IMAGE rows, files in TEMP), the second 新設 with a
-    ''' 上部工 and its 径間; a location map. K002 is the new 工事 to read into. K001 is selected and
-    ''' ticked in the 工事 list.
-    ''' </summary>
-    Private Shared Function Setup(Optional ByVal iniEdit As Action(Of IniAccess) = Nothing) As String
-        Dim dir As String = TestApp.Init(iniEdit)
-        For Each f As String In Directory.GetFiles(Bin, "*.XML").Concat(Directory.GetFiles(Bin, "*.DTD"))
-            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
-        Next
-        TestApp.Startup(dir)
-        For Each s As String In {
-            "INSERT INTO KOJI VALUES ('国道1号橋梁補修工事','K001','2024','関東地方整備局','道路建設株式会社','山田太郎','03-1234-5678','供用','2025','3','佐藤一郎','鈴木次郎','03-1234-5678','03-1234-5679','info@example.jp','東京国道事務所','高橋三郎','田中四郎','伊藤五郎','20240401','20250331','2024-04-01',NULL)",
-            "INSERT INTO KOJI (工事名称, 工事番号, 工事年度, 供用未供用) VALUES ('取込先工事','K002','2025','未供用')",
-            "INSERT INTO D010橋梁 VALUES ('K001','D010','0001','1','20240001','現道','B-1','2','改良','日本橋','13102','中央区',12.3,45,49.5,27.0,1911,'重要文化財'" & Office & ",'0',NULL,NULL)",
-            "INSERT INTO D010橋梁 VALUES ('K001','D010','0015','1','20240002','現道','B-2','1','新設','京橋','13102','中央区',13.1,10,20.0,12.5,2024,'新設橋'" & Office & ",'0',NULL,NULL)",
-            "INSERT INTO D015橋梁上部工 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','1','2','改良','鋼アーチ',2" & Office & ",NULL)",
-            "INSERT INTO D015橋梁上部工 VALUES ('K001','D010','0015','1','20240002','現道','B-2','0001','1','1','新設','PC桁',1" & Office & ",NULL)",
-            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0001','1','1','1',24.7,'2','改良'" & Office & ")",
-            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','0002','1','2','2',24.8,'2','改良'" & Office & ")",
-            "INSERT INTO D017橋梁径間 VALUES ('K001','D010','0015','1','20240002','現道','B-2','0001','0001','1','1','1',20.0,'1','新設'" & Office & ")",
-            "INSERT INTO D01A橋梁図面類 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0001','2','改良','401','一般図','日本橋一般図','日本橋','1','202404','A3','zu1.jpg','電子'" & Office & ",NULL)",
-            "INSERT INTO D01A橋梁図面類 VALUES ('K001','D010','0001','1','20240001','現道','B-1','0002','2','改良','435','写真','日本橋全景','日本橋','2','202404','A4','ph1.jpg','電子'" & Office & ",NULL)",
-            "INSERT INTO IMAGE VALUES ('K001',NULL,NULL,'1',3,'ichizu.pdf')"}
-            TestApp.Sql(dir & "\施設情報.mdb", s)
-        Next
-        For Each img As String In {"1zu1.jpg", "2ph1.jpg"}
-            TestApp.Sql(dir & "\施設情報.mdb", "INSERT INTO IMAGE VALUES ('K001','D010','B-1','20240001'," & img(0) & ",'" & img.Substring(1) & "')")
-            Directory.CreateDirectory(dir & "/TEMP/K001/D010/B-120240001" & img(0))
-            File.WriteAllText(dir & "/TEMP/K001/D010/B-120240001" & img(0) & "/" & img.Substring(1), img)
-        Next
-        File.WriteAllText(dir & "/TEMP/K001/ichizu.pdf", "%PDF-1.4 location map")
-
-        Dim main As frmMain = MyProject.Forms.frmMain
-        main.Show()
-        Ui.ClickCell(main.DataGridView1, 1, 0)
-        main.DataGridView1.Item(0, 0).Value = True
-        Ui.Answer = DialogResult.Yes
-        Return dir
-    End Function
-
     ''' <summary>電子納品データ出力 of K001 into an electronic-delivery folder (its INDEX_C.XML there).</summary>
     Private Shared Function OutputXml(ByVal dir As String) As String
-        Dim out As String = dir & "/deliv/K001"
-        Directory.CreateDirectory(out)
-        Dim sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding(932)
-        File.WriteAllText(out & "/INDEX_C.XML", File.ReadAllText(dir & "/INDEX_C05.XML", sjis).Replace("<工事番号></", "<工事番号>K001</"), sjis)
-        Dim f As frmDataOut = MyProject.Forms.frmDataOut
-        f.Show()
-        f.dirWrite.Path = out
-        Ui.Handlers("frmKouji") = Sub(k) DirectCast(k, frmKouji).cbUpdate.PerformClick()
-        f.pbInfo.PerformClick()
-        Ui.Handlers("frmDataOutCheck") = Sub(c) c.Close()
-        f.pbWrite.PerformClick()
-        f.Dispose()
+        DeliveryTests.Output(DeliveryTests.DeliveryFolder(dir))
         Return dir & "/deliv"
     End Function
 
@@ -115,7 +60,7 @@ Public Class ImportTests
 
     <Fact>
     Public Sub XmlDeliveryIsReadIntoANewKojiOneFacilityThenAll()
-        Dim dir As String = Setup()
+        Dim dir As String = DeliveryTests.Setup()
         Dim deliv As String = OutputXml(dir)
         Ui.Messages.Clear()
 
@@ -144,7 +89,7 @@ Public Class ImportTests
 
     <Fact>
     Public Sub TextDeliveryIsReadIntoANewKoji()
-        Dim dir As String = Setup(Sub(ini) ini.SetProfile("Sisetu", "FileSpec", "1"))
+        Dim dir As String = DeliveryTests.Setup(Sub(ini) ini.SetProfile("Sisetu", "FileSpec", "1"))
         Directory.CreateDirectory(dir & "/text")
         Dim f As frmDataOut = MyProject.Forms.frmDataOut
         f.Show()
@@ -172,7 +117,7 @@ Public Class ImportTests
 
     <Fact>
     Public Sub CancelInTheFolderOrFacilityChoiceReadsNothing()
-        Dim dir As String = Setup()
+        Dim dir As String = DeliveryTests.Setup()
         Dim deliv As String = OutputXml(dir)
         Read(False, Sub(d) Folder(d, deliv), Sub(p) Pick(p, 0))
         Ui.Messages.Clear()

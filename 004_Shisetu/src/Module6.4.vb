@@ -89,6 +89,10 @@ Partial Module Module6
         '帳票テーブルに定義されている表すべてに対して行う
         For i = 0 To UBound(gstrSisetu)
 
+            ' There is one entry per record, and the query below reads every record of the entry's
+            ' key, so an entry repeating the key before it has been checked already.
+            If i > 0 AndAlso gintKoshuCnt(i) = gintKoshuCnt(i - 1) AndAlso gstrHuzuNo(i) = gstrHuzuNo(i - 1) AndAlso gstrSeiriNo1(i) = gstrSeiriNo1(i - 1) Then Continue For
+
             'INDEX
             gintHyoIdx = gintKoshuCnt(i) - 1
 

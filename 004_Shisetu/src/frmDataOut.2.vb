@@ -559,6 +559,7 @@ NextKojiParam:
             If giChkCnt >= 2 Then
                 Call MsgBox("１工事のみ選択してください。", MsgBoxStyle.Exclamation, "選択工事数")
                 Call Me.Close()
+                Exit Sub
             End If
             ' 工事指示書を外クラーク施設に対応するファイルに変更
             'INDEX.XML

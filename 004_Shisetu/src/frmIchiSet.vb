@@ -556,7 +556,7 @@ Friend Class frmIchiSet
                 '元ファイルを開く
                 If System.IO.File.Exists(sFilePath) Then
 
-                    System.Diagnostics.Process.Start(sFilePath)
+                    Call WinApi.ShellExecuteA(Me.Handle.ToInt32, "Open", sFilePath, "", "", 1)
 
                 End If
 

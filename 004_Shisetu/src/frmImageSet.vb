@@ -821,7 +821,7 @@ Friend Class frmImageSet
                         End If
                     End If
                     If File.Exists(fname) Then
-                        Process.Start(fname)
+                        Call WinApi.ShellExecuteA(Me.Handle.ToInt32, "Open", fname, "", "", 1)
                     End If
                 End If
             ElseIf e.ColumnIndex = 2 Then
@@ -996,7 +996,7 @@ Friend Class frmImageSet
                         End If
                     End If
                     If File.Exists(fname) = True Then
-                        Process.Start(fname)
+                        Call WinApi.ShellExecuteA(Me.Handle.ToInt32, "Open", fname, "", "", 1)
                     End If
                 End If
             ElseIf e.ColumnIndex = 2 Then

@@ -365,9 +365,6 @@ Err_PrintPreView:
 
             If iAns = vbYes Then        '更新処理へ
 
-                ' Both flags are cleared before the save, not after it.
-                iHozonFlg = 0
-                giSikutyosonFlg = 0
                 iAns = mDataSave()              'データベースを更新します
 
                 If iAns = 1 Then        '更新ではなく閉じるが選ばれた
@@ -689,10 +686,13 @@ Err_PrintPreView:
         Select Case giOyaKoFlg
             Case 0
                 stTable = gsOyaTableName(giOyaPos)
+                tbShisetu.Text = gsOyaSisetuName(giOyaPos)
             Case 1
                 stTable = gsKoTableName(giKoPos)
+                tbShisetu.Text = gsKoSisetuName(giKoPos)
             Case 2
                 stTable = gsMagoTableName(giMagoPos)
+                tbShisetu.Text = gsMagoSisetuName(giMagoPos)
         End Select
 
         ' Reusing the previous input is enabled only when that data came from the same table this

@@ -36,14 +36,17 @@ Friend Class frmTop
 
     Private Sub cbDaichou_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbDaichou.Click
         frmShisetuSelect2.ShowDialog()
+        frmShisetuSelect2.Dispose()
     End Sub
 
     Private Sub cbTyouyou1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTyouyou1.Click
         frmTyouyou1.ShowDialog()
+        frmTyouyou1.Dispose()
     End Sub
 
     Private Sub cbTyouyou2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTyouyou2.Click
         frmTyouyou2.ShowDialog()
+        frmTyouyou2.Dispose()
     End Sub
 
     ' The data check and the delivery output disable frmMain while they run, so they are shown
@@ -58,6 +61,7 @@ Friend Class frmTop
         Dim sChecked As String = gsKoji_no(0)
         gsKoji_no(0) = gsKojiArray(1)
         frmIchiSet.ShowDialog()
+        frmIchiSet.Dispose()
         gsKoji_no(0) = sChecked
     End Sub
 
