@@ -68,6 +68,17 @@ Public Class DeliveryTests
         f.Dispose()
     End Sub
 
+    ''' <summary>frmDataOut in text mode ([Sisetu] FileSpec=1): K001.dsj written into the folder text of the test's folder.</summary>
+    Friend Shared Sub OutputText(ByVal dir As String)
+        Directory.CreateDirectory(dir & "/text")
+        Dim f As frmDataOut = MyProject.Forms.frmDataOut
+        f.Show()
+        f.dirWrite.Path = dir & "/text"
+        f.tbFName.Text = "K001"
+        f.pbWrite.PerformClick()
+        f.Dispose()
+    End Sub
+
     Private Shared Function Text(ByVal file As String) As String
         Return IO.File.ReadAllText(file, Sjis)
     End Function
@@ -75,12 +86,7 @@ Public Class DeliveryTests
     <Fact>
     Public Sub TextModeWritesTheDsjFileOfTheCheckedKoji()
         Dim dir As String = Setup(Sub(ini) ini.SetProfile("Sisetu", "FileSpec", "1"))
-        Directory.CreateDirectory(dir & "/text")
-        Dim f As frmDataOut = MyProject.Forms.frmDataOut
-        f.Show()
-        f.dirWrite.Path = dir & "/text"
-        f.tbFName.Text = "K001"
-        f.pbWrite.PerformClick()
+        OutputText(dir)
 
         Dim lines() As String = File.ReadAllLines(dir & "/text/K001.dsj")
         Assert.Equal("KT,""国道1号橋梁補修工事"",""K001"",""2024"",""関東地方整備局"",""道路建設株式会社"",""山田太郎"",""03-1234-5678""", lines(0))
@@ -90,7 +96,6 @@ Public Class DeliveryTests
         Assert.Equal(19, lines.Length)
         Assert.False(IsDBNull(TestApp.Sql(dir & "\施設情報.mdb", "SELECT ファイル出力日付 FROM KOJI").Fields(0).Value))
         Assert.Equal("データ出力が完了しました。", Ui.Messages.Last())
-        f.Dispose()
     End Sub
 
     <Fact>

@@ -90,13 +90,7 @@ Public Class ImportTests
     <Fact>
     Public Sub TextDeliveryIsReadIntoANewKoji()
         Dim dir As String = DeliveryTests.Setup(Sub(ini) ini.SetProfile("Sisetu", "FileSpec", "1"))
-        Directory.CreateDirectory(dir & "/text")
-        Dim f As frmDataOut = MyProject.Forms.frmDataOut
-        f.Show()
-        f.dirWrite.Path = dir & "/text"
-        f.tbFName.Text = "K001"
-        f.pbWrite.PerformClick()
-        f.Dispose()
+        DeliveryTests.OutputText(dir)
         Ui.Messages.Clear()
 
         ' このデータを変更しますか？ はい: each facility keeps its 整理番号１.
