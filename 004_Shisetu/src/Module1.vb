@@ -120,9 +120,9 @@ Module Module1
     ''' 点検表DBの親テーブルのテーブル名を取得する
     ''' </summary>
     Public Function GetOyaTable() As Boolean
+        Dim I_RS As Recordset = Nothing
         Try
             Dim POS As Integer
-            Dim I_RS As Recordset
             Dim STRSQL As String
 
             ' Clearing first means a failed read leaves Nothing rather than arrays from an earlier
@@ -145,7 +145,7 @@ Module Module1
             End If
 
             giOyaTableSu = I_RS.RecordCount
-            I_RS.MoveFirst()
+            If giOyaTableSu > 0 Then I_RS.MoveFirst()
 
             ' These four arrays are parallel, and one index identifies the same hyo row in each.
             ReDim gsOyaTableName(giOyaTableSu - 1)
@@ -172,6 +172,8 @@ Module Module1
             MsgBox("親テーブルのテーブル名を取得失敗しました。(Module1:GetOyaTable() " & ex.Message & ")", MsgBoxStyle.Exclamation)
             Return False
 
+        Finally
+            If I_RS IsNot Nothing Then I_RS.Close()
         End Try
 
     End Function
@@ -215,6 +217,7 @@ Module Module1
             ' as Nothing.
             If I_RS.EOF Then
                 I_RS.Close()
+                pPrCloseDB()
                 GetKoTableName = True
                 Exit Function
             End If
@@ -297,6 +300,7 @@ Module Module1
         ' With no grandchildren, giMagoTableSu stays 0 and the grandchild arrays stay Nothing.
         If giMagoTableSu = 0 Then '孫がない場合
             I_RS.Close()
+            pPrCloseDB()
             Exit Function
         End If
 
