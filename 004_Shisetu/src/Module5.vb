@@ -94,7 +94,7 @@ Module Module5
 
                 ' The table is used only when 入力対象有無フラグ is 1. Otherwise iType = -1 makes every DT
                 ' line up to the next DM line be ignored.
-                If rs.Fields(3).Value = 1 Then
+                If Not rs.EOF AndAlso rs.Fields(3).Value = 1 Then
                     sKoshuNo = rs.Fields(0).Value
                     sDbTableName = rs.Fields(1).Value
                     iType = rs.Fields(2).Value
@@ -254,7 +254,7 @@ Module Module5
                                             ' error label.
                                             On Error Resume Next
                                             rs.Fields(sDatabase(i)).Value = sLines(i + 2)
-                                            On Error GoTo 0
+                                            On Error GoTo Err_SisetuInfoSave
                                         End If
                                 End Select
                             Next
@@ -331,6 +331,7 @@ Cancel_SisetuInfoSave:
             sSeiri1Knrk = Mid(rs.Fields(0).Value, 5)
             iNewSeiri1Key = CStr(CShort(sSeiri1Knrk) + 1)
         End If
+        rs.Close()
         iLastSeiri1Key = sNengetu & VB6.Format((iNewSeiri1Key), "0000")
         MakeSeiriNo1 = iLastSeiri1Key
 
@@ -363,7 +364,7 @@ Cancel_SisetuInfoSave:
             sBuf = ConvStr(Replace(sBuf, """", ""))
             sLines = Split(sBuf, ",")
 
-            If sLines(0) = "DT" And sLines(1) = sSisetuName Then
+            If sLines(0) = "DT" AndAlso sLines(1) = sSisetuName Then
                 '↑施設名が一致した場合
                 '２行目の名称が一致した場合、今度は整理番号が一致するか調べる      ２行目以降の時だけ実行
 
@@ -388,6 +389,7 @@ Cancel_SisetuInfoSave:
 
 Err_ChushutuSisetuCount:
         Get_ChushutuSisetuCount = 0
+        Call FileClose(f)
         Exit Function
 
     End Function
