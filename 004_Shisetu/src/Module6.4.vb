@@ -247,6 +247,14 @@ Partial Module Module6
 ' Fields at EOF raises an error, as do errors raised inside ChkDataCheckKousyu.
 err:
         ChkDataCheck = 2
+        If Not rcd_Koshu Is Nothing Then
+            rcd_Koshu.Close()
+            rcd_Koshu = Nothing
+        End If
+        If Not rcd_Sisetu Is Nothing Then
+            rcd_Sisetu.Close()
+            rcd_Sisetu = Nothing
+        End If
         Exit Function
 
     End Function
@@ -278,6 +286,11 @@ err:
         Dim i As Short
         Dim strKey(5) As String         '項目名
         Dim strItem As String           '項目名
+        Dim lngErrNo As Integer = 0
+        Dim strErrSrc As String = ""
+        Dim strErrDesc As String = ""
+
+        On Error GoTo errKousyu
 
         '親
         If intOya = 0 Then
@@ -491,6 +504,7 @@ err:
         Loop
 
 ChkDataCheckKousyuNext:
+        On Error GoTo 0
 
         ' This is the shared exit for both early jumps and the normal end. Each recordset is
         ' closed only if it was opened.
@@ -508,6 +522,17 @@ ChkDataCheckKousyuNext:
             rsCode.Close()
             rsCode = Nothing
         End If
+
+        If lngErrNo <> 0 Then
+            Err.Raise(lngErrNo, strErrSrc, strErrDesc)
+        End If
+        Exit Sub
+
+errKousyu:
+        lngErrNo = Err.Number
+        strErrSrc = Err.Source
+        strErrDesc = Err.Description
+        Resume ChkDataCheckKousyuNext
 
     End Sub
 
