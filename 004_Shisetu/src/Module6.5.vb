@@ -312,6 +312,7 @@ Partial Module Module6
                         b_XlBook2.Close()
 
                     Catch ex As Exception
+                        Throw
                     End Try
 
 
