@@ -232,12 +232,12 @@ Public Class LedgerTests
         Assert.Equal({255, 128, 128}, CType(Cell(copy, "01橋梁", "F12").CellStyle.FillForegroundColorColor, NPOI.HSSF.Util.HSSFColor).RGB.Select(Function(b) CInt(b)))
         Assert.True(System.IO.File.Exists(dir & "/out/CODE.xls") And System.IO.File.Exists(dir & "/out/DIALOG.xls"))
 
-        ' Keeping what was read: the valid value is stored, the one too long is not.
+        ' Keeping what was read before this file: none of this file's values is stored.
         Ui.Answer = DialogResult.No
         Read()
         Assert.Equal("台帳の読み込みは終了しましたが、エラーが発生しております。詳しくはERR_LOGを参照してください。", Ui.Messages.Last())
         Dim rs As DAO.Recordset = TestApp.Sql(dir & "\施設情報.mdb", "SELECT 名称, 幅員 FROM D010橋梁 WHERE 整理番号１ = '20240001'")
-        Assert.Equal({"新日本橋", "27.25"}, {rs.Fields(0).Value, Convert.ToString(rs.Fields(1).Value)})
+        Assert.Equal({"日本橋", "27.25"}, {rs.Fields(0).Value, Convert.ToString(rs.Fields(1).Value)})
     End Sub
 
     <Fact>

@@ -25,6 +25,9 @@ Partial Module Module6
         Dim bChkSts As Boolean = False
         Dim j As Integer
         Dim runcount As Integer = 0
+        Dim bFileTrans As Boolean = False
+        Dim bUserCommit As Boolean = False
+        Dim bReadSts As Boolean = False
         Dim mlpWnd As Integer
         Dim sTmpMsg As String
         Dim iRet As Integer
@@ -43,7 +46,8 @@ Partial Module Module6
 
             pWS = DAODBEngine_definst.Workspaces.Item(0)
             ' One transaction spans all files. It is committed after the loop, or committed or
-            ' rolled back in the Catch according to runcount.
+            ' rolled back in the Catch according to runcount. Each file has its own inside it,
+            ' rolled back when that file is skipped or fails.
             pWS.BeginTrans()
 
             ' With an empty file list the loop is skipped and the transaction commits with nothing
@@ -80,6 +84,8 @@ Partial Module Module6
                 '2007.06.27 エラー時の回避 ----------------------------------------
                 sChkSheetMsg = ""
                 bCntExit = False
+                pWS.BeginTrans()
+                bFileTrans = True
 
                 ' The index found here stays in i and is used below as the parent table index for
                 ' this file.
@@ -103,6 +109,7 @@ Partial Module Module6
                     sChkDaichoSts = UpdateDaicho(xlSh, i, n - 1, 0)
 
                     If sChkDaichoSts = True Then '道路台帳ヘッダへの書込み成功なら
+                        bReadSts = True
 
                         Call pGetKoHyoTable(gprDB, gsOyaTableName(i), gsOyaKousyuName(i))
                         For j = 0 To giKoTableSu - 1
@@ -138,28 +145,33 @@ Partial Module Module6
                                                vbYesNoCancel + vbExclamation + vbDefaultButton1)
                                 Case MsgBoxResult.Yes
                                     runcount = 1
+                                    pWS.Rollback()
+                                    bFileTrans = False
                                 Case MsgBoxResult.No
                                     runcount = 1
+                                    bUserCommit = True
                                     Throw New Exception
                                 Case MsgBoxResult.Cancel
                                     runcount = 2
                                     Throw New Exception
                             End Select
                         End If
-                        '新しい整理番号を付番
-                        If miEntryFlg = 1 Or miEntryFlg = 3 Then
-                            gtypeDaichoKey(n - 1).SeiriNo1 = MakeSeiriNo1(gsOyaTableName(i), gsOyaKousyuName(i), gsKojiArray(1))
-                            ' Stored one below the number MakeSeiriNo1 returns, so it must be
-                            ' numeric text. For example "105" becomes "104".
-                            gtypeDaichoKey(n - 1).SeiriNo1 = CStr(CInt(gtypeDaichoKey(n - 1).SeiriNo1) - 1)
-                        End If
-                        gblnOutErrFlg = SetNewSeiriNo(n - 1, i)
-                        If gblnOutErrFlg Then
-                            runcount = 2
-                            ' Suppresses the generic error box in the Catch for this failure.
-                            ' runcount 2 still rolls back.
-                            bChkSts = True
-                            Throw New Exception
+                        If bFileTrans Then
+                            '新しい整理番号を付番
+                            If miEntryFlg = 1 Or miEntryFlg = 3 Then
+                                gtypeDaichoKey(n - 1).SeiriNo1 = MakeSeiriNo1(gsOyaTableName(i), gsOyaKousyuName(i), gsKojiArray(1))
+                                ' Stored one below the number MakeSeiriNo1 returns, so it must be
+                                ' numeric text. For example "105" becomes "104".
+                                gtypeDaichoKey(n - 1).SeiriNo1 = CStr(CInt(gtypeDaichoKey(n - 1).SeiriNo1) - 1)
+                            End If
+                            gblnOutErrFlg = SetNewSeiriNo(n - 1, i)
+                            If gblnOutErrFlg Then
+                                runcount = 2
+                                ' Suppresses the generic error box in the Catch for this failure.
+                                ' runcount 2 still rolls back.
+                                bChkSts = True
+                                Throw New Exception
+                            End If
                         End If
 
                     End If
@@ -176,6 +188,7 @@ Partial Module Module6
                             runcount = 1
                         Case MsgBoxResult.No
                             runcount = 1
+                            bUserCommit = True
                             Throw New Exception
                         Case MsgBoxResult.Cancel
                             runcount = 2
@@ -184,6 +197,10 @@ Partial Module Module6
                 End If
                 '2007.06.27 エラー時の回避 ----------------------------------------
 
+                If bFileTrans Then
+                    pWS.CommitTrans()
+                    bFileTrans = False
+                End If
                 For Each xlsheet In xlSh
                     xlsheet.Protect("<SHEET_PASSWORD>")
                     ReleaseCOMObject(xlsheet)
@@ -204,7 +221,7 @@ Partial Module Module6
 
             '2007.06.27 エラー時の回避 ----------------------------------------
             If runcount = 0 Then
-                If sChkDaichoSts = True Then
+                If bReadSts = True Then
                     MsgBox("台帳の読み込みは正常に終了しました。", vbInformation)
                 Else
                     MsgBox("台帳は読み込まれせんでした｡" & vbCr & "（データは修正されていません）", vbInformation)
@@ -227,7 +244,11 @@ Partial Module Module6
 
             ' Any exception not raised by a dialog choice falls through to 2, so an unexpected
             ' failure rolls back every file read in this run.
-            If runcount = 0 Then
+            If bFileTrans Then
+                pWS.Rollback()
+                bFileTrans = False
+            End If
+            If Not bUserCommit Then
                 runcount = 2
             End If
 
