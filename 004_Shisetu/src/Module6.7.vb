@@ -319,10 +319,12 @@ Partial Module Module6
         Exit Function
 SetNewSeiriNo_Exit:
         ' Errors are ignored here because rs0 is Nothing unless the failure came from the span
-        ' check, and either recordset may already be closed.
+        ' check, and any recordset may already be closed.
         On Error Resume Next
         rs0.Close()
         rs0 = Nothing
+        rsMagoHyo.Close()
+        rsMagoHyo = Nothing
         rsKoHyo.Close()
         rsKoHyo = Nothing
     End Function
@@ -408,6 +410,10 @@ SetNewSeiriNo_Exit:
             MsgBox("入力不可のの項目のセルをグレーアウト＆ロックでエラーが発生しました。(Module6:SetNotInput " & ex.Message & ")", vbCritical)
         Finally
             ' Releases whatever references were held when the loop ended or failed.
+            If rs IsNot Nothing Then
+                rs.Close()
+                rs = Nothing
+            End If
             ReleaseCOMObject(xlInterior)
             ReleaseCOMObject(xlRange)
             ReleaseCOMObject(xlWork)
