@@ -200,6 +200,8 @@ Partial Module Module6
                 strSql = strSql & " GROUP BY [表番号] "
                 rs = gprDB.OpenRecordset(strSql, DAO.RecordsetTypeEnum.dbOpenDynaset)  '現在の表に対するテンプレートファイル名を取得
                 If rs.EOF Then
+                    rs.Close()
+                    rs = Nothing
                     n = n + 1
                 Else
                     gstrFile = ConvStr(rs.Fields(0).Value)
@@ -375,8 +377,8 @@ Partial Module Module6
                     Loop
                     ReleaseCOMObject(objSheet)
 
-                    ' A failure to protect or save is swallowed here, so the other workbooks are
-                    ' still processed.
+                    ' A failure to protect or save stops the run and is reported by the outer
+                    ' handler.
                     Try
                         For Each objSheet In objSheets
                             objSheet.Protect("lorsato")
@@ -389,6 +391,7 @@ Partial Module Module6
                         objBook.Close()
 
                     Catch ex As Exception
+                        Throw
                     End Try
 
                     objApp.ScreenUpdating = True
@@ -501,7 +504,7 @@ Partial Module Module6
                     '．（全角）が存在するか
                     intIdx2 = InStr(strValue, "．")
                     '存在する位置を代入
-                    If intIdx <> 0 Or intIdx2 <> 0 Then
+                    If intIdx = 0 Or intIdx2 = 0 Then
                         ' When only one kind of decimal point is present, the sum is that point's
                         ' position, because the other InStr result is 0.
                         intPos = intIdx + intIdx2
