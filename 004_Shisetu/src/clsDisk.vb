@@ -36,6 +36,7 @@ Friend Class clsDisk
     Private Const SHFMT_OPT_QUICK As Integer = 0
     Private Const SHFMT_OPT_FULL As Integer = 1
     Private Const SHFMT_OPT_SYSONLY As Integer = 2
+    Private Const SHFMT_ID_DEFAULT As Integer = &HFFFF
 
     ' フォーマット結果
     Private Const SHFMT_ERROR As Integer = -1
@@ -344,7 +345,7 @@ Friend Class clsDisk
         Dim lngRet As Integer
         Dim enumRet As GENUMDISKNETCONNECTRESULT
 
-        enumProfile = CType(IIf(enumProfile = GENUMDISKNETCONNECTOPT.eDriveNetProfileUpdate, GENUMDISKNETCONNECTOPT.eDriveNetProfileNone, GENUMDISKNETCONNECTOPT.eDriveNetProfileUpdate), clsDisk.GENUMDISKNETCONNECTOPT)
+        enumProfile = CType(IIf(enumProfile = GENUMDISKNETCONNECTOPT.eDriveNetProfileUpdate, GENUMDISKNETCONNECTOPT.eDriveNetProfileUpdate, GENUMDISKNETCONNECTOPT.eDriveNetProfileNone), clsDisk.GENUMDISKNETCONNECTOPT)
 
         lngRet = WNetCancelConnection2(strLocalName, enumProfile, True)
 
@@ -409,14 +410,16 @@ Friend Class clsDisk
                                 Optional ByVal enumConnectType As GENUMDISKCONNECTTYPE = clsDisk.GENUMDISKCONNECTTYPE.eDriveConnectDisk _
                                 ) As clsDisk.GENUMDISKCONNECTRESULT
 
-        ' Only the five listed codes are reported as such. Zero and every other code come back as
-        ' eDriveConnect.
+        ' Only the five listed codes are reported as such, and -1 (cancelled) as eDriveConnectCancel.
+        ' Zero and every other code come back as eDriveConnect.
         Dim lngRet As Integer
         Dim enumRet As GENUMDISKCONNECTRESULT
 
         lngRet = WNetConnectionDialog(lngDestWindow, enumConnectType)
 
         Select Case lngRet
+            Case -1
+                enumRet = GENUMDISKCONNECTRESULT.eDriveConnectCancel
             Case CANCEL_ERROR, ERROR_EXTENDED_ERROR, ERROR_INVALID_PASSWORD, ERROR_NO_NETWORK, ERROR_NOT_ENOUGH_MEMORY
                 enumRet = CType(lngRet, GENUMDISKCONNECTRESULT)
             Case Else
@@ -464,7 +467,7 @@ Friend Class clsDisk
         ' A nonzero item list pointer means a folder was chosen.
         If lngReturn Then
             SHGetPathFromIDList(lngReturn, strPass)
-            mFolderDlg = strPass
+            mFolderDlg = strPass.TrimEnd(ChrW(0))
         Else
             mFolderDlg = "Cancel"
         End If
@@ -492,6 +495,8 @@ Friend Class clsDisk
         lngRet = WNetDisconnectDialog(lngDestWindow, enumConnectType)
 
         Select Case lngRet
+            Case -1
+                enumRet = GENUMDISKDISCONNECTRESULT.eDriveDisConnectCancel
             Case CANCEL_ERROR, ERROR_EXTENDED_ERROR, ERROR_NO_NETWORK, ERROR_NOT_ENOUGH_MEMORY
                 enumRet = CType(lngRet, GENUMDISKDISCONNECTRESULT)
             Case Else
@@ -519,9 +524,9 @@ Friend Class clsDisk
                            ) As clsDisk.GENUMDISKFORMATRESULT
 
         ' strDstDriveName must match an entry exactly as mEnumLogicalDrive stores it, e.g. "C:\"
-        ' in upper case. Its position in that list is the number passed to SHFormatDrive.
+        ' in upper case. Its drive letter gives the number passed to SHFormatDrive.
         Dim lngIdx As Integer
-        Dim udtOffset As Integer
+        Dim udtOffset As Integer = -1
         Dim lngRet As Integer
         Dim enumRet As GENUMDISKFORMATRESULT
         Dim lngNumLogDevice As Integer
@@ -531,12 +536,17 @@ Friend Class clsDisk
 
         For lngIdx = 0 To lngNumLogDevice - 1
             If strDriveName(lngIdx) = strDstDriveName Then
-                udtOffset = lngIdx
+                udtOffset = Asc(strDriveName(lngIdx)) - Asc("A")
                 Exit For
             End If
         Next
 
-        lngRet = SHFormatDrive(lngDestWindow, udtOffset, SHFMT_OPT_QUICK, enumFormatOpt)
+        If udtOffset < 0 Then
+            mFormatDialog = GENUMDISKFORMATRESULT.eDriveFormatError
+            Exit Function
+        End If
+
+        lngRet = SHFormatDrive(lngDestWindow, udtOffset, SHFMT_ID_DEFAULT, enumFormatOpt)
 
         ' SHFormatDrive returns a positive value on success and one of the negative SHFMT codes
         ' otherwise.
@@ -750,7 +760,7 @@ Friend Class clsDisk
         Dim lngRet As Integer
 
         With udtOpenFileName
-            .flags = OFN_FILEMUSTEXIST Or OFN_PATHMUSTEXIST Or OFN_HIDEREADONLY
+            .flags = OFN_PATHMUSTEXIST Or OFN_HIDEREADONLY
             .hInstance = CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.GetHInstance.ToInt32)
             .hwndOwner = nHandle
             .lpstrTitle = "ファイルを保存"

@@ -501,7 +501,7 @@ Partial Friend Class frmImageMount
 
         With ImgOrgThumb
             ' 初期ディレクトリとマスクをセット
-            .FilePath = pStrCorrect(Strings.Left(buff, InStr(1, buff, Chr(0)) - 1))
+            .FilePath = pStrCorrect(buff)
             .FileExt = "JPG;JPEG;P21;TIF;TIFF"
             .GetFiles()
             .Display()
