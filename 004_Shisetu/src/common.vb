@@ -17,7 +17,7 @@ Friend Module WinApi
     Public Declare Function WritePrivateProfileSection Lib "kernel32" Alias _
     "WritePrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     Public Declare Function ShellExecuteA Lib "SHELL32" (ByVal hwd As Integer, ByVal ope As String, ByVal file As String, ByVal para As String, ByVal cdir As String, ByVal show As Integer) As Integer
-    Public Declare Function ShellExecuteW Lib "SHELL32" (ByVal hwd As Integer, ByVal ope As String, ByVal file As String, ByVal para As String, ByVal cdir As String, ByVal show As Integer) As Integer
+    Public Declare Unicode Function ShellExecuteW Lib "SHELL32" (ByVal hwd As Integer, ByVal ope As String, ByVal file As String, ByVal para As String, ByVal cdir As String, ByVal show As Integer) As Integer
     Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
     ''' <summary>
     ''' This call waits until the target window has handled the message, so a window that is not
