@@ -102,14 +102,23 @@ Friend Class frmDaichouIn
         ' If any open fails, the handler stops at the label without reading or saving the path and
         ' the form stays open.
         If Not pPrOpenDB() Then GoTo Command1_Click_Err
-        If Not pSisetuOpenDB() Then GoTo Command1_Click_Err
-        If Not pHistoryOpenDB() Then GoTo Command1_Click_Err
+        If Not pSisetuOpenDB() Then
+            pPrCloseDB()
+            GoTo Command1_Click_Err
+        End If
+        If Not pHistoryOpenDB() Then
+            pPrCloseDB()
+            pSisetuCloseDB()
+            GoTo Command1_Click_Err
+        End If
 
-        ReadDaicho(strDaichouFileName)
-
-        pPrCloseDB()
-        pSisetuCloseDB()        '28.02.02
-        pHistoryCloseDB()
+        Try
+            ReadDaicho(strDaichouFileName)
+        Finally
+            pPrCloseDB()
+            pSisetuCloseDB()        '28.02.02
+            pHistoryCloseDB()
+        End Try
 
         obIni.SetProfile("Daichou", "Daichou_In_Path", gstrDaichoFilePath)
         pnlProgressbar1.Visible = False     '台帳出力プログレスバーを非表示
@@ -145,7 +154,10 @@ Command1_Click_Err:
         Me.Command1.Enabled = 0
 
         If Not pPrOpenDB() Then GoTo frmDaichouIn_Load_Err
-        If Not pSisetuOpenDB() Then GoTo frmDaichouIn_Load_Err
+        If Not pSisetuOpenDB() Then
+            pPrCloseDB()
+            GoTo frmDaichouIn_Load_Err
+        End If
 
         '新しい台帳を読み込む
         gintErrWriteFlg = 1
@@ -153,6 +165,8 @@ Command1_Click_Err:
             pPrCloseDB()
             pSisetuCloseDB()    ' 2013.01.15 Add
             Me.Close()
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End If
 
         pPrCloseDB()
@@ -174,6 +188,7 @@ Command1_Click_Err:
         Exit Sub
 
 frmDaichouIn_Load_Err:
+        Cursor.Current = Cursors.Default
 	End Sub
 	
 	Private Sub frmDaichouIn_Resize(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Resize
