@@ -104,10 +104,10 @@ Friend Class frmDaichouOut
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-            If pSisetuOpenDB() = False Then GoTo Ee
-            If pPrOpenDB() = False Then GoTo Ee
+            If pSisetuOpenDB() = False Then Throw New Exception("エラーメッセージ")
+            If pPrOpenDB() = False Then Throw New Exception("エラーメッセージ")
 
-            If pHistoryOpenDB() = False Then GoTo Ee
+            If pHistoryOpenDB() = False Then Throw New Exception("エラーメッセージ")
 
             Select Case gintInputDaichoFlg
                 Case 1, 4, 6
@@ -202,7 +202,7 @@ Ee:
             For j = 0 To filWrite.Items.Count - 1
 				' Counts any listed file that starts with the base name, e.g. "A01" matches both
 				' "A01.xls" and "A01_2.xls".
-				If 1 = InStr(1, filWrite.Items(j), sBaseFile) Then
+				If 1 = InStr(1, filWrite.Items(j), sBaseFile) AndAlso (i = 0 OrElse Array.IndexOf(gstrDaichoFileName, filWrite.Items(j)) < 0) Then
                     i = i + 1
                     ' Entries are stored from index 1, so index 0 stays empty and the array length
                     ' is the match count plus one.
