@@ -88,6 +88,11 @@ Public Class DeliveryTests
         Dim dir As String = Setup(Sub(ini) ini.SetProfile("Sisetu", "FileSpec", "1"))
         OutputText(dir)
 
+        ' Written again under the same name, typed without its extension: it asks before overwriting.
+        Ui.Messages.Clear()
+        OutputText(dir)
+        Assert.StartsWith("ファイルが存在しています。", Ui.Messages(0))
+
         Dim lines() As String = File.ReadAllLines(dir & "/text/K001.dsj")
         Assert.Equal("KT,""国道1号橋梁補修工事"",""K001"",""2024"",""関東地方整備局"",""道路建設株式会社"",""山田太郎"",""03-1234-5678""", lines(0))
         Assert.StartsWith("DM,""橋梁"",""路線"",""現旧区分（コード）""", lines(1))

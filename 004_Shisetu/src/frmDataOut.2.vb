@@ -33,8 +33,10 @@ Partial Friend Class frmDataOut
             Exit Sub
         End If
         If pPrOpenDB = False Then
+            Call pSisetuCloseDB()
             Exit Sub
         End If
+        On Error GoTo DataOutErr
         ' インプットデータ開く
         FileOpen(1, fsFName, OpenMode.Output)
         Cursor.Current = Cursors.WaitCursor
@@ -51,6 +53,7 @@ Partial Friend Class frmDataOut
             rs = gSisetuDB.OpenRecordset(fsstr, DAO.RecordsetTypeEnum.dbOpenDynaset)
             If rs.EOF = True Then
                 ' A works with no KOJI row writes no lines and gets no date stamp.
+                rs.Close()
                 GoTo NextKojiParam
             Else
                 rs.MoveFirst()
@@ -90,6 +93,7 @@ Partial Friend Class frmDataOut
                 fsstr = fsstr & " AND [工種番号]='" & Replace(gsOyaKousyuName(i), "'", "''") & "'"
                 rsqK = gSisetuDB.OpenRecordset(fsstr, DAO.RecordsetTypeEnum.dbOpenDynaset)
                 If rsqK.EOF = True Then
+                    rsqK.Close()
                     GoTo NextOyaTable
                 Else
                     ' MoveLast makes the dynaset count every row, so RecordCount is complete
@@ -168,6 +172,7 @@ Partial Friend Class frmDataOut
                                 ' The label sits just before the Next of the i4 loop. A parent row
                                 ' with no rows in this child table skips its grandchild tables too
                                 ' and moves on to the next parent row.
+                                rsqM.Close()
                                 GoTo NextKoTable
                             Else
 
@@ -243,6 +248,7 @@ Partial Friend Class frmDataOut
                                             ' The label sits just before the Next of the i6s loop,
                                             ' so an empty result moves on to the next 整理番号２, not
                                             ' the next grandchild table.
+                                            rsqM.Close()
                                             GoTo NextMagoTable
                                         Else
                                             rsqM.MoveFirst()
@@ -315,6 +321,14 @@ NextKojiParam:
         ' メッセージ出力
         'データ出力完了
         MsgBox("データ出力が完了しました。", MsgBoxStyle.Information, "データ出力")
+        Exit Sub
+DataOutErr:
+        Dim exOut As Exception = Err.GetException()
+        FileClose(1)
+        Cursor.Current = Cursors.Default
+        Call pPrCloseDB()
+        Call pSisetuCloseDB()
+        Throw exOut
 
     End Sub
 
@@ -533,9 +547,8 @@ NextKojiParam:
             Else
                 '        ファイル名存在チェック
                 For j = 1 To iTotal
-                    ' The match is against the name as typed, not against fsFName after the
-                    ' extension rule.
-                    If tbFName.Text = filWrite.Items(j - 1) Then
+                    ' The match is against the file name of fsFName after the extension rule.
+                    If StrComp(fs.GetFileName(fsFName), CStr(filWrite.Items(j - 1)), CompareMethod.Text) = 0 Then
 
                         If MsgBox("ファイルが存在しています。" & Chr(13) & "上書きしますか？", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), "ファイル書き込み") = MsgBoxResult.Yes Then
 

@@ -106,6 +106,11 @@ Namespace Scripting
             Return New File(target)
         End Function
 
+        ''' <summary>The last part of the path, whether or not it exists.</summary>
+        Public Function GetFileName(ByVal Path As String) As String
+            Return Global.System.IO.Path.GetFileName(Path.Replace("\"c, "/"c))
+        End Function
+
         Public Function GetFolder(ByVal FolderPath As String) As Folder
             Dim target As String = Full(FolderPath)
             If Not Global.System.IO.Directory.Exists(target) Then Throw New Global.System.IO.DirectoryNotFoundException("Path not found: " & FolderPath)
