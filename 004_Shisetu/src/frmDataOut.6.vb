@@ -334,7 +334,7 @@ Partial Friend Class frmDataOut
                 ts2.WriteLine(wkstr)
             ElseIf VB.InStr(wkstr, "</工事番号>") <> 0 Then
             ElseIf VB.InStr(wkstr, "<工事名称>") <> 0 Then
-                wkstr = vbTab & "<工事名称>" + gsKojiArray(0) + "</工事名称>"
+                wkstr = vbTab & "<工事名称>" + System.Security.SecurityElement.Escape(gsKojiArray(0)) + "</工事名称>"
                 ts2.WriteLine(wkstr)
             ElseIf VB.InStr(wkstr, "</工事名称>") <> 0 Then
 
@@ -347,7 +347,7 @@ Partial Friend Class frmDataOut
             ElseIf VB.InStr(wkstr, "<その他オリジナルファイルフォルダ日本語名>") <> 0 Then
             ElseIf VB.InStr(wkstr, "</その他オリジナルファイルフォルダ日本語名>") <> 0 Then
             ElseIf VB.InStr(wkstr, "<請負者名>") <> 0 Then
-                wkstr = vbTab & "<請負者名>" + gsKojiArray(4) + "</請負者名>"
+                wkstr = vbTab & "<請負者名>" + System.Security.SecurityElement.Escape(gsKojiArray(4)) + "</請負者名>"
                 ts2.WriteLine(wkstr)
             ElseIf VB.InStr(wkstr, "</請負者名>") <> 0 Then
             Else
@@ -442,7 +442,7 @@ Partial Friend Class frmDataOut
     ''' <summary>
     ''' Runs the facility register check and returns True only if the check did not fail (resultCode
     ''' is not 2), it recorded no result items, and the project has a location map. Any exception is
-    ''' swallowed and gives False. The form is re-enabled in every case.
+    ''' reported and gives False. The form is re-enabled in every case.
     ''' </summary>
     Private Function ChkDaichoData() As Boolean
         Dim objFS As Scripting.FileSystemObject
@@ -550,10 +550,13 @@ Partial Friend Class frmDataOut
                 Exit Try
             End If
             If Not pSisetuOpenDB() Then
+                pPrCloseDB()
                 Exit Try
             End If
             If gblnDaichouFlg Then
                 If Not pHistoryOpenDB() Then
+                    pPrCloseDB()
+                    pSisetuCloseDB()
                     Exit Try
                 End If
             End If
@@ -620,6 +623,14 @@ Partial Friend Class frmDataOut
             End Try
 
         Catch ex As Exception
+            frmPrgsDlg.Close()
+            frmMain.Enabled = True
+            pPrCloseDB()
+            pSisetuCloseDB()
+            If gblnDaichouFlg Then
+                pHistoryCloseDB()
+            End If
+            MsgBox("データチェックに失敗しました。" & vbCr & vbCr & ex.Message, MsgBoxStyle.Critical, "データチェック")
         Finally
         End Try
 
