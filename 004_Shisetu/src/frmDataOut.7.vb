@@ -76,7 +76,7 @@ Partial Friend Class frmDataOut
                         lTmp = ""
                         If IsDBNull(MainDB.Fields(i - 1).Value) Then
                             lTmp = ""
-                        ElseIf IsDate(MainDB.Fields(i - 1).Value) Then
+                        ElseIf TypeOf MainDB.Fields(i - 1).Value Is Date Then
                             lTmp = VB6.Format(CStr(MainDB.Fields(i - 1).Value), "yyyy/mm/dd")
                         Else
                             lTmp = MainDB.Fields(i - 1).Value
