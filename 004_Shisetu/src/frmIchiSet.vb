@@ -149,7 +149,7 @@ Friend Class frmIchiSet
             End If
 
             ''施設管理データベースのクローズ
-            Call pPrCloseDB()
+            Call pSisetuCloseDB()
 
         Catch ex As Exception
 
@@ -206,6 +206,7 @@ Friend Class frmIchiSet
 
             ' 削除確認メッセージの表示
             If MsgBox(sMsg, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "位置図ファイル登録") = MsgBoxResult.No Then
+                Call pSisetuCloseDB()
                 Exit Sub
             End If
 
@@ -294,7 +295,7 @@ Friend Class frmIchiSet
         End If
 
         ''施設管理データベースのクローズ
-        Call pPrCloseDB()
+        Call pSisetuCloseDB()
 
         Me.Close()
 
@@ -408,7 +409,7 @@ Friend Class frmIchiSet
                     gSisetuDB.Execute(sSQL)
 
                     '施設管理データベースのクローズ
-                    Call pPrCloseDB()
+                    Call pSisetuCloseDB()
 
                     sFolder = "\TEMP\" & gsKoji_no(0) & "\"
                     sFolder = sFolder.Replace("?", "_")
@@ -514,7 +515,7 @@ Friend Class frmIchiSet
 
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             If Not DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value Is Nothing AndAlso ConvStr(DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value).Length > 0 Then
                 ' Delete is enabled only after clicking a non-empty name cell, which also
                 ' guarantees that CurrentCell is set for pbIchizuDel_Click.
@@ -594,6 +595,7 @@ Friend Class frmIchiSet
             DataGridView1.Item(4, rowno).Value = ofd.FileName
             DataGridView1.Item(1, rowno).Style.BackColor = Color.White
             DataGridView1.CurrentCell = Nothing
+            pbIchizuDel.Enabled = False
             ' Marks unsaved changes, so pbBack asks before closing and pbSet writes to the
             ' database.
             iIchizuUpFlg = True
@@ -667,6 +669,7 @@ Friend Class frmIchiSet
                 e.Graphics.DrawLine(indexPen, x2, y, x2, y + e.RowBounds.Height - 1)        'row右線
                 y = e.RowBounds.Top + e.RowBounds.Height - 1
                 e.Graphics.DrawLine(indexPen, x, y, x2, y)                'row下線
+                indexPen.Dispose()
             End If
         End If
 
