@@ -456,7 +456,7 @@ Partial Friend Class frmImageMount
                 ProgBar.Visible = False
             End If
 
-            UpdImage()
+            If ret Then UpdImage()
         End If
         ImgWork.FreeMemory(ImgWork.ImageHandle)
         ImgWork.ImageHandle = 0
