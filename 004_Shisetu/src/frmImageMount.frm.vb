@@ -313,7 +313,8 @@ Partial Friend Class frmImageMount
             '---画像ＤＢのクローズ------------------------------------------------------
             pSisetuCloseDB()
         Catch excep As System.Exception
-
+            pSisetuCloseDB()
+            MsgBox("画像一覧表示でエラーが発生しました。" & " (" & excep.Message & ")", MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub UpdImage()
@@ -525,6 +526,7 @@ Partial Friend Class frmImageMount
             ' The rollback also discards the IMAGE row added earlier in the same transaction.
             pwsc1.Rollback()
             pwsc1 = Nothing
+            pSisetuCloseDB()
             MsgBox("DB登録処理でエラーが発生しました。" & " (" & excep.Message & ")", MsgBoxStyle.Critical)
         End Try
     End Sub
