@@ -116,13 +116,19 @@ Friend Class frmImageSet
         Dim i, lRowMax As Integer
 
         '項目ワークテーブルの作成
+        DataGridView1.RowCount = 10
+        DataGridView2.RowCount = 10
         For i = 0 To 9
             ' Clearing is needed because SetSpread also runs again after frmImageMount closes.
             DataGridView1(1, i).Value = Nothing
+            DataGridView1(1, i).Style.BackColor = Color.White
             DataGridView1(3, i).Value = Nothing
+            DataGridView1(4, i).Value = Nothing
             DataGridView1(5, i).Value = Nothing
             DataGridView2(1, i).Value = Nothing
+            DataGridView2(1, i).Style.BackColor = Color.White
             DataGridView2(3, i).Value = Nothing
+            DataGridView2(4, i).Value = Nothing
             DataGridView2(5, i).Value = Nothing
         Next
         'データベースよりデータテーブル
@@ -210,6 +216,7 @@ Friend Class frmImageSet
                                 DataGridView1(5, i).Value = "2"
                             End If
                         End If
+                        MyBaseRecSet.Close()
                     End If
 
                     myRecSet.MoveNext()
@@ -277,6 +284,7 @@ Friend Class frmImageSet
                                 DataGridView2(5, i).Value = "2"
                             End If
                         End If
+                        MyBaseRecSet.Close()
                     End If
 
                     myRecSet.MoveNext()
@@ -287,7 +295,7 @@ Friend Class frmImageSet
 
             ' Closes the connection opened for both lists. It is reached only when the photo block
             ' runs to its end.
-            Call pPrCloseDB()
+            Call pSisetuCloseDB()
 
         Catch exc As System.Exception
             MsgBox("画像設定：写真一覧表作成でエラーが発生しました。 (" & exc.Message & ")", MsgBoxStyle.Critical)
@@ -466,7 +474,7 @@ Friend Class frmImageSet
             MsgBox("画像設定：写真ファイル登録でエラーが発生しました。 (" & exc.Message & ")", MsgBoxStyle.Critical)
         End Try
 
-        Call pPrCloseDB()
+        Call pSisetuCloseDB()
 
         ' The form closes even when a block above showed an error, because each block catches its
         ' own exceptions.
@@ -634,7 +642,7 @@ Friend Class frmImageSet
                     File.Delete(sFilePath)
                 End If
 
-                Call pPrCloseDB()
+                Call pSisetuCloseDB()
             Else
                 '何もしない
                 Return
@@ -738,7 +746,7 @@ Friend Class frmImageSet
                     File.Delete(sFilePath)
                 End If
 
-                Call pPrCloseDB()
+                Call pSisetuCloseDB()
 
             Else
                 '何もしない
@@ -773,7 +781,7 @@ Friend Class frmImageSet
 
     Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         ' Only the name column enables deleting, and the other list's delete button is turned off.
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
 
             pbSyasinDel.Enabled = False
             If (DataGridView1(e.ColumnIndex, e.RowIndex).Value IsNot Nothing) AndAlso _
@@ -850,6 +858,7 @@ Friend Class frmImageSet
                     '図面ファイル書き込み
                     setZumen(openFileDialog.FileName, e.RowIndex)
                     DataGridView1.CurrentCell = Nothing
+                    pbZumenDel.Enabled = False
                 End If
             End If
         Catch exc As System.Exception
@@ -920,6 +929,8 @@ Friend Class frmImageSet
             Else
                 findFlg = True
             End If
+            rcSet2.Close()
+            Call pSisetuCloseDB()
 
             If findFlg = True Then
                 MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
@@ -953,7 +964,7 @@ Friend Class frmImageSet
     End Sub
 
     Private Sub DataGridView2_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
 
             pbZumenDel.Enabled = False
             If (DataGridView2(e.ColumnIndex, e.RowIndex).Value IsNot Nothing) AndAlso _
@@ -1022,6 +1033,7 @@ Friend Class frmImageSet
                     '写真ファイル書き込み
                     setSyasin(openFileDialog.FileName, e.RowIndex)
                     DataGridView2.CurrentCell = Nothing
+                    pbSyasinDel.Enabled = False
                 End If
             End If
         Catch exc As System.Exception
@@ -1089,6 +1101,8 @@ Friend Class frmImageSet
             Else
                 findFlg = True
             End If
+            rcSet.Close()
+            Call pSisetuCloseDB()
 
             If findFlg = True Then
                 MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
@@ -1181,6 +1195,7 @@ Friend Class frmImageSet
                 '線の太さによっては下側の線が見えない時があるので、Bottomから1pixel上に図を描くこととする
                 y = rect.Top + e.RowBounds.Height - 1
                 e.Graphics.DrawLine(bs, x, y, x2, y)
+                bs.Dispose()
             End If
         End If
     End Sub
