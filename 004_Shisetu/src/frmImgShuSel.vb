@@ -136,6 +136,7 @@ Friend Class frmImgShuSel
             '表説明ＤＢを開く
             If pPrOpenDB() Then
             Else
+                Call pSisetuCloseDB()
                 Exit Sub
             End If
 
@@ -152,6 +153,9 @@ Friend Class frmImgShuSel
                 sSQL = "SELECT * FROM " & gsOyaTableName(i)
                 sSQL = sSQL & " WHERE 工事番号='" & SqlEsc(gsKoji_no(0)) & "'"
                 sSQL = sSQL & " AND 工種番号='" & SqlEsc(gsOyaKousyuName(i)) & "'"
+                If Not myFzRcSet Is Nothing Then
+                    myFzRcSet.Close()
+                End If
                 myFzRcSet = gSisetuDB.OpenRecordset(sSQL, 2)
 
                 '「図面類」のデータが存在するかチェック
@@ -228,6 +232,7 @@ Friend Class frmImgShuSel
                         ' the outer Catch.
                         Select Case Integer.Parse(ConvStr(myRcSet.Fields(1).Value))
                             Case 0 'その他
+                                sFld = ""
                             Case 1 '名称
                                 sFld = "名称"
                             Case 2 '市区町村
@@ -285,7 +290,7 @@ Friend Class frmImgShuSel
             End If
 
             '工種データセットクローズ
-            If Not myPrRcSet Is Nothing Then
+            If Not myFzRcSet Is Nothing Then
                 myFzRcSet.Close()
             End If
 
@@ -300,6 +305,15 @@ Friend Class frmImgShuSel
             End If
 
         Catch ex As Exception
+            ' Closing each database also closes the recordsets still open on it.
+            Try
+                Call pPrCloseDB()
+            Catch
+            End Try
+            Try
+                Call pSisetuCloseDB()
+            Catch
+            End Try
             MsgBox("画像設定：施設一覧表作成でエラーが発生しました。 (" + ex.Message + ")", MsgBoxStyle.Critical)
         End Try
 
@@ -325,7 +339,7 @@ Friend Class frmImgShuSel
                 DataGridView1.Columns(0).DefaultCellStyle.SelectionForeColor = Color.Black
                 For loopX = 1 To 5
                     DataGridView1.Columns(loopX).DefaultCellStyle.SelectionBackColor = Color.Black
-                    DataGridView1.Columns(loopX).DefaultCellStyle.SelectionBackColor = Color.White
+                    DataGridView1.Columns(loopX).DefaultCellStyle.SelectionForeColor = Color.White
                 Next
                 firstclick = False
 
