@@ -59,6 +59,23 @@ Public Class KoujiTests
         Assert.Equal("1", main.tbKensu.Text)
         Assert.StartsWith("工事番号が既存の工事情報で使用されています。", Ui.Messages(0))
         Assert.Contains("工事名のデータが大きすぎます。", Ui.Messages.Last())
+
+        ' Saved from 戻る, a refused entry leaves the form open too.
+        Dim stayed As Boolean = False
+        Ui.Handlers("frmKouji") = Sub(f)
+                                      Dim k As frmKouji = DirectCast(f, frmKouji)
+                                      k.tbKojiName.Text = "別の工事"
+                                      k.tbKojiNo.Text = "K001"
+                                      k.tbKojiYear.Text = "2025"
+                                      Ui.Answer = DialogResult.Yes
+                                      k.cbBack.PerformClick()
+                                      stayed = k.Visible
+                                      Ui.Answer = DialogResult.No
+                                      If k.Visible Then k.cbBack.PerformClick()
+                                  End Sub
+        main.cbNew.PerformClick()
+        Assert.True(stayed)
+        Assert.Equal("1", main.tbKensu.Text)
         main.Close()
     End Sub
 

@@ -49,6 +49,7 @@ Partial Friend Class frmKouji
                     ' Yes runs the full save path, which also closes the form and redraws the main
                     ' screen.
                     Call cbUpdate_Click(cbUpdate, New System.EventArgs())
+                    Exit Sub
                 ' No drops the edits; the form closes below without writing anything.
                 Case MsgBoxResult.No '次へ（入力が変更されたと見なす）<-工事情報は一度登録
 
@@ -99,6 +100,8 @@ Partial Friend Class frmKouji
         iKosin_flg = mChkKey()
         ' 3 means the new number is already used by another project; nothing has been written yet.
         If iKosin_flg = 3 Then
+            Call pSisetuCloseDB()
+            Call pPrCloseDB()
             Exit Sub
         End If
         Call mKojiUpdate(iKosin_flg) '工事情報の更新
@@ -305,7 +308,7 @@ Partial Friend Class frmKouji
         ' Fiscal year must be exactly 4 characters, numeric and 1900 or later.
         If Len(tbKojiYear.Text) <> 4 Then blnErrFlg = True
         If Not IsNumeric(tbKojiYear.Text) Then blnErrFlg = True
-        If CShort(tbKojiYear.Text) < 1900 Then blnErrFlg = True
+        If Not blnErrFlg AndAlso CShort(tbKojiYear.Text) < 1900 Then blnErrFlg = True
         If blnErrFlg = True Then
             showErrorMessage("工事年度の値が間違っています。", 2)
             mTextChk = False
@@ -832,6 +835,7 @@ Partial Friend Class frmKouji
             Else
                 mChkKey = 2 '新規入力
             End If
+            rs.Close()
         Else
             mChkKey = 0
         End If
