@@ -130,13 +130,13 @@ Friend Class frmSelMedia
                     sInput_Path = ConvStr(DataGridView1.Item(1, iUpMedia).Value)
                 End If
 
-                If DataGridView1.Item(1, iUpMedia).Value Is Nothing Then
+                If DataGridView1.Item(3, iUpMedia).Value Is Nothing Then
                     iInputMeida = 0
                 Else
                     iInputMeida = CInt(DataGridView1.Item(3, iUpMedia).Value)
                 End If
 
-                sHead_Mess = "メディア " & sInput_Path & " : "
+                sHead_Mess = "メディア " & iInputMeida & " : "
                 iErrFlg(iUpMedia) = 0
 
                 '保存先が入力されていない場合
@@ -340,9 +340,11 @@ Friend Class frmSelMedia
                 fso = Nothing
             End If
             If (tsrcFrom IsNot Nothing) Then
+                tsrcFrom.Close()
                 tsrcFrom = Nothing
             End If
             If (tsrcInto IsNot Nothing) Then
+                tsrcInto.Close()
                 tsrcInto = Nothing
             End If
             If (fsoCopyFrom IsNot Nothing) Then
