@@ -99,6 +99,9 @@ Friend Class frmTyouyou1
             strFileName = My.Application.Info.DirectoryPath & "\f1.xls"
 
             If Dir(strFileName) = "" Then
+                pPrCloseDB()
+                pSisetuCloseDB()
+                pHistoryCloseDB()
                 Cursor.Current = Cursors.Default
                 MsgBox("Excelファイルを正常に開くことができませんでした。", CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle), gstrSystemTitle)
                 Exit Sub
