@@ -36,6 +36,9 @@ Friend Class frmTyouyou2
         Dim objBooks As Microsoft.Office.Interop.Excel.Workbooks = Nothing
         Dim strFoleder As String
         Dim p As Integer
+        Dim blnSisetuOpen As Boolean = False
+        Dim blnPrOpen As Boolean = False
+        Dim blnHistoryOpen As Boolean = False
 
         ' The same p is passed to all three report builders in turn.
         p = 1
@@ -51,8 +54,11 @@ Friend Class frmTyouyou2
             ' Returning here still runs Finally. The Excel objects are still Nothing at this
             ' point.
             If pSisetuOpenDB() = False Then Return
+            blnSisetuOpen = True
             If pPrOpenDB() = False Then Return
+            blnPrOpen = True
             If pHistoryOpenDB() = False Then Return
+            blnHistoryOpen = True
 
             strFoleder = My.Application.Info.DirectoryPath
 
@@ -118,8 +124,11 @@ Friend Class frmTyouyou2
             ReleaseCOMObject(Sheet)
 
             pPrCloseDB()
+            blnPrOpen = False
             pSisetuCloseDB()
+            blnSisetuOpen = False
             pHistoryCloseDB()
+            blnHistoryOpen = False
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
@@ -157,6 +166,10 @@ Friend Class frmTyouyou2
             MsgBox("帳票印刷エラーが発生しました。(" & ex.Message & ")", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
         Finally
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+
+            If blnPrOpen Then pPrCloseDB()
+            If blnSisetuOpen Then pSisetuCloseDB()
+            If blnHistoryOpen Then pHistoryCloseDB()
 
             'COMオブジェクト解放時にエラーが発生するへの対策として
             'COMオブジェクト解放（エクセルブック）しておく
