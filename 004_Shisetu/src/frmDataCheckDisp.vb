@@ -365,7 +365,7 @@ Friend Class frmDataCheckDisp
 					For iCnt = 3 To 7
 						If IsDBNull(RecSet.Fields(iCnt - 1).Value) Then
 							DataGridView1(iCnt, irec).Value = ""
-						ElseIf IsDate(RecSet.Fields(iCnt - 1).Value) Then
+						ElseIf TypeOf RecSet.Fields(iCnt - 1).Value Is Date Then
 							DataGridView1(iCnt, irec).Value = VB6.Format(CStr(RecSet.Fields(iCnt - 1).Value), "yyyy/mm/dd")
 						Else
 							DataGridView1(iCnt, irec).Value = CStr(RecSet.Fields(iCnt - 1).Value)
