@@ -153,7 +153,6 @@ Friend Class frmDaichouOut
             Me.Close()
 
             Exit Sub
-Ee:
         Catch ex As Exception
             Call pPrCloseDB()
             Call pSisetuCloseDB()
