@@ -195,7 +195,6 @@ Partial Public Class frmDataOutCheck
             ReleaseCOMObject(rng)
 
             ReleaseCOMObject(ws)
-            ReleaseCOMObject(ws)
             ReleaseCOMObject(xlSheets)
             ReleaseCOMObject(xlBook1)
             ReleaseCOMObject(xlBooks)
