@@ -875,24 +875,24 @@ Friend Class frmImageSet
         Dim findFlg As Boolean
         Try
             Dim i, j As Integer
-            Dim filePath, msg, MsgTitle, sSql As String
+            Dim filePath, sFileName, sMsg, sSql As String
             Dim rcSet2 As DAO.Recordset
 
             filePath = filename
             ' Only the file name is kept. The full path stays in filePath for the copy at save
             ' time.
-            msg = Path.GetFileName(filePath)
+            sFileName = Path.GetFileName(filePath)
 
             i = 0
-            msg = UCase(msg)
+            sFileName = UCase(sFileName)
             ' The name is upper-cased first. More than 12 characters, the 8.3 limit, is refused.
-            If Len(msg) > 12 Then
+            If Len(sFileName) > 12 Then
                 i = -1
             Else
                 ' The last four characters, the dot and the extension, are skipped. For
                 ' "AB_1.JPG", only "AB_1" is checked against the allowed set.
-                For j = 1 To Len(msg) - 4
-                    If InStr(1, "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_", Mid(msg, j, 1)) = 0 Then
+                For j = 1 To Len(sFileName) - 4
+                    If InStr(1, "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_", Mid(sFileName, j, 1)) = 0 Then
                         i = -1
                         Exit For
                     End If
@@ -909,7 +909,7 @@ Friend Class frmImageSet
                                         gtImgSel.tFuzu & _
                                         gtImgSel.tSei1 & "1\"
             sRetFolder = ConvStr(Replace(sRetFolder, "?", "_"))
-            MsgTitle = "既に登録されているファイルです。" & vbCr & vbCr & "ファイルを確認して、" & vbCr & vbCr & "再度、登録し直して下さい。"
+            sMsg = "既に登録されているファイルです。" & vbCr & vbCr & "ファイルを確認して、" & vbCr & vbCr & "再度、登録し直して下さい。"
 
             ' 初期処理
             If pSisetuOpenDB() = False Then Exit Sub
@@ -922,7 +922,7 @@ Friend Class frmImageSet
             ' The name check covers every kind except 3, so a name already saved as a photo is
             ' refused for a drawing, and the other way round.
             sSql = sSql & " AND [種別]<>3"
-            sSql = sSql & " AND [ファイル名]='" & SqlStr(msg) & "'"
+            sSql = sSql & " AND [ファイル名]='" & SqlStr(sFileName) & "'"
             rcSet2 = gSisetuDB.OpenRecordset(sSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
             If rcSet2.EOF = True Then
                 findFlg = False
@@ -933,7 +933,7 @@ Friend Class frmImageSet
             Call pSisetuCloseDB()
 
             If findFlg = True Then
-                MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
+                MsgBox(sMsg, MsgBoxStyle.Exclamation, "画像ファイル再登録")
                 ' Undoes the count added before the dialog was shown, so a refused pick does not
                 ' count as an unsaved change.
                 iZmnUpFlg = iZmnUpFlg - 1
@@ -944,8 +944,8 @@ Friend Class frmImageSet
             ' database.
             For i = 0 To DataGridView1.RowCount - 1
                 If DataGridView1(1, i).Value IsNot Nothing AndAlso _
-                    msg = ConvStr(DataGridView1(1, i).Value) Then
-                    MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
+                    sFileName = ConvStr(DataGridView1(1, i).Value) Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, "画像ファイル再登録")
                     iZmnUpFlg = iZmnUpFlg - 1
                     Exit Sub
                 End If
@@ -954,7 +954,7 @@ Friend Class frmImageSet
             ' Column 4 gets the source path that pbSet_Click copies from. Column 3 is left alone,
             ' so the old stored name is still known at save time.
             DataGridView1(4, rno).Value = filePath
-            DataGridView1(1, rno).Value = msg
+            DataGridView1(1, rno).Value = sFileName
             DataGridView1(1, rno).Style.BackColor = Color.White
             Return
 
@@ -1050,21 +1050,21 @@ Friend Class frmImageSet
         Dim findFlg As Boolean
         Try
             Dim i, j As Integer
-            Dim filePath, msg, MsgTitle, sSql As String
+            Dim filePath, sFileName, sMsg, sSql As String
             Dim rcSet As DAO.Recordset
 
             filePath = filename
-            msg = Path.GetFileName(filePath)
+            sFileName = Path.GetFileName(filePath)
 
             i = 0
-            msg = UCase(msg)
-            If Len(msg) > 12 Then
+            sFileName = UCase(sFileName)
+            If Len(sFileName) > 12 Then
                 i = -1
             Else
                 ' Same rule as drawings: the last four characters are skipped. "PHOTO_01.JPG" has
                 ' 12 characters, and its first 8 are checked.
-                For j = 1 To Len(msg) - 4
-                    If InStr(1, "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_", Mid(msg, j, 1)) = 0 Then
+                For j = 1 To Len(sFileName) - 4
+                    If InStr(1, "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_", Mid(sFileName, j, 1)) = 0 Then
                         i = -1
                         Exit For
                     End If
@@ -1083,7 +1083,7 @@ Friend Class frmImageSet
                                         gtImgSel.tSei1 & "2\"
             sRetFolder = ConvStr(Replace(sRetFolder, "?", "_"))
 
-            MsgTitle = "既に登録されているファイルです。" & vbCr & vbCr & "ファイルを確認して、" & vbCr & vbCr & "再度、登録し直して下さい。"
+            sMsg = "既に登録されているファイルです。" & vbCr & vbCr & "ファイルを確認して、" & vbCr & vbCr & "再度、登録し直して下さい。"
 
             ' 初期処理
             If pSisetuOpenDB() = False Then Exit Sub
@@ -1094,7 +1094,7 @@ Friend Class frmImageSet
             sSql = sSql & " AND [附図対応番号]='" & SqlStr(gtImgSel.tFuzu) & "'"
             sSql = sSql & " AND [整理番号１]='" & SqlStr(gtImgSel.tSei1) & "'"
             sSql = sSql & " AND [種別]<>3"
-            sSql = sSql & " AND [ファイル名]='" & SqlStr(msg) & "'"
+            sSql = sSql & " AND [ファイル名]='" & SqlStr(sFileName) & "'"
             rcSet = gSisetuDB.OpenRecordset(sSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
             If rcSet.EOF = True Then
                 findFlg = False
@@ -1105,15 +1105,15 @@ Friend Class frmImageSet
             Call pSisetuCloseDB()
 
             If findFlg = True Then
-                MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
+                MsgBox(sMsg, MsgBoxStyle.Exclamation, "画像ファイル再登録")
                 iSsnUpFlg = iSsnUpFlg - 1
                 Exit Sub
             End If
 
             For i = 0 To DataGridView2.RowCount - 1
                 If DataGridView2(1, i).Value IsNot Nothing AndAlso _
-                    msg = ConvStr(DataGridView2(1, i).Value) Then
-                    MsgBox(MsgTitle, MsgBoxStyle.Exclamation, "画像ファイル再登録")
+                    sFileName = ConvStr(DataGridView2(1, i).Value) Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, "画像ファイル再登録")
                     iSsnUpFlg = iSsnUpFlg - 1
                     Exit Sub
                 End If
@@ -1121,7 +1121,7 @@ Friend Class frmImageSet
             ' Column 4 keeps the full source path for the copy at save. Column 1 gets the
             ' upper-cased bare name.
             DataGridView2(4, rno).Value = filePath
-            DataGridView2(1, rno).Value = msg
+            DataGridView2(1, rno).Value = sFileName
             DataGridView2(1, rno).Style.BackColor = Color.White
             Return
 
