@@ -692,7 +692,7 @@ pUpdateKoshu_Err:
 		Dim strParent As String
 		Dim strSQL As String
 		Dim prKoushu As DAO.Recordset
-		Dim strSet As Boolean
+		Dim bChecked As Boolean
 		Dim strKo As String
 		
 		'ヘッダーの行上でクリックされた時、チェックボックスがついているセルだった時
@@ -701,13 +701,13 @@ pUpdateKoshu_Err:
 			' with 0 rather than 1 because CInt(True) is -1.
 			If DataGridView1(0, e.RowIndex).Value Is Nothing Then
 				DataGridView1(0, e.RowIndex).Value = 1
-				strSet = 1
+				bChecked = True
 			ElseIf CInt(DataGridView1(0, e.RowIndex).Value) = 0 Then
 				DataGridView1(0, e.RowIndex).Value = 1
-				strSet = 1
+				bChecked = True
 			Else
 				DataGridView1(0, e.RowIndex).Value = 0
-				strSet = 0
+				bChecked = False
 			End If
 			
 			If PstrOya(e.RowIndex) = "" Then
@@ -721,11 +721,11 @@ pUpdateKoshu_Err:
 			'同じ工種名を配置しているものを選択状態にする
 			For ii = 0 To DataGridView1.RowCount - 1
 				If ConvStr(DataGridView1(1, ii).Value) = strParent OrElse ConvStr(DataGridView1(1, ii).Value) = strKo Then
-					DataGridView1(0, ii).Value = strSet
+					DataGridView1(0, ii).Value = bChecked
 				ElseIf PstrOya(ii) = strParent And PstrOya(ii) <> "" Then 
-					DataGridView1(0, ii).Value = strSet
+					DataGridView1(0, ii).Value = bChecked
 				ElseIf PstrKo(ii) = strKo And PstrKo(ii) <> "" Then 
-					DataGridView1(0, ii).Value = strSet
+					DataGridView1(0, ii).Value = bChecked
 				End If
 			Next 
 			pbRun.Enabled = False
