@@ -103,10 +103,10 @@ Friend Class clsDisk
     Private Const OFN_SHOWHELP As Short = 16            '[ヘルプ]ボタンを表示する
     '****** OPENFILEDIALOG　定数******
 
-    Private m_Delegate As test_Delegate
+    Private m_Delegate As BrowseCallbackDelegate
 
     ' フォルダブラウズのコールバック用デリゲート
-    Public Delegate Function test_Delegate(ByVal hWnd As Integer, ByVal uMsg As Integer, ByVal lParam As Integer, ByVal lpData As Integer) As Integer
+    Public Delegate Function BrowseCallbackDelegate(ByVal hWnd As Integer, ByVal uMsg As Integer, ByVal lParam As Integer, ByVal lpData As Integer) As Integer
 
     '*** API関数 ***
 
@@ -271,7 +271,7 @@ Friend Class clsDisk
         ''' Marshalled as a native function pointer, so the delegate object must stay referenced
         ''' while the dialog is open.
         ''' </summary>
-        Dim lpfn As test_Delegate
+        Dim lpfn As BrowseCallbackDelegate
         ''' <summary>
         ''' The dialog hands this value to the callback as lpData; this is how the start path
         ''' reaches it.
@@ -443,7 +443,7 @@ Friend Class clsDisk
         ' Callers compare against that word, not against an empty string.
         Dim udtBrowseInfo As BROWSEINFO
         Dim lngReturn As Integer
-        Dim strPass As String
+        Dim strPath As String
 
         With udtBrowseInfo
             .hwndOwner = nHwnd
@@ -456,18 +456,18 @@ Friend Class clsDisk
             ' The delegate is kept in m_Delegate rather than in a local so it stays alive while
             ' native code may still call it. It is set up only when a start path is given;
             ' otherwise no callback is installed.
-            m_Delegate = New test_Delegate(AddressOf WinApi.BrowseCallbackProc)
+            m_Delegate = New BrowseCallbackDelegate(AddressOf WinApi.BrowseCallbackProc)
             udtBrowseInfo.lpfn = m_Delegate
             udtBrowseInfo.lParam = rStartPath
         End If
 
         lngReturn = SHBrowseForFolder(udtBrowseInfo)
 
-        strPass = StrDup(256, ChrW(0))
+        strPath = StrDup(256, ChrW(0))
         ' A nonzero item list pointer means a folder was chosen.
         If lngReturn Then
-            SHGetPathFromIDList(lngReturn, strPass)
-            mFolderDlg = strPass.TrimEnd(ChrW(0))
+            SHGetPathFromIDList(lngReturn, strPath)
+            mFolderDlg = strPath.TrimEnd(ChrW(0))
         Else
             mFolderDlg = "Cancel"
         End If
@@ -526,7 +526,7 @@ Friend Class clsDisk
         ' strDstDriveName must match an entry exactly as mEnumLogicalDrive stores it, e.g. "C:\"
         ' in upper case. Its drive letter gives the number passed to SHFormatDrive.
         Dim lngIdx As Integer
-        Dim udtOffset As Integer = -1
+        Dim lngDriveNo As Integer = -1
         Dim lngRet As Integer
         Dim enumRet As GENUMDISKFORMATRESULT
         Dim lngNumLogDevice As Integer
@@ -536,17 +536,17 @@ Friend Class clsDisk
 
         For lngIdx = 0 To lngNumLogDevice - 1
             If strDriveName(lngIdx) = strDstDriveName Then
-                udtOffset = Asc(strDriveName(lngIdx)) - Asc("A")
+                lngDriveNo = Asc(strDriveName(lngIdx)) - Asc("A")
                 Exit For
             End If
         Next
 
-        If udtOffset < 0 Then
+        If lngDriveNo < 0 Then
             mFormatDialog = GENUMDISKFORMATRESULT.eDriveFormatError
             Exit Function
         End If
 
-        lngRet = SHFormatDrive(lngDestWindow, udtOffset, SHFMT_ID_DEFAULT, enumFormatOpt)
+        lngRet = SHFormatDrive(lngDestWindow, lngDriveNo, SHFMT_ID_DEFAULT, enumFormatOpt)
 
         ' SHFormatDrive returns a positive value on success and one of the negative SHFMT codes
         ' otherwise.
