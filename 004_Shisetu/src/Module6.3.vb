@@ -31,7 +31,7 @@ Partial Module Module6
         Dim strData As String, strHyoki As String
         Dim strTmp As String
         Dim rngWork As Excel.Range
-        Dim xlInt As Excel.Interior
+        Dim xlInterior As Excel.Interior
         Dim shpPic As Excel.Shape
         Dim shpsPic As Excel.Shapes
 
@@ -424,16 +424,16 @@ Partial Module Module6
 
                         If strData <> strRireki Then
                             rngWork = xlFirst.Range(strCodeRange)
-                            xlInt = rngWork.Interior
-                            xlInt.Color = RGB(214, 214, 214)
-                            ReleaseCOMObject(xlInt)
+                            xlInterior = rngWork.Interior
+                            xlInterior.Color = RGB(214, 214, 214)
+                            ReleaseCOMObject(xlInterior)
                             ReleaseCOMObject(rngWork)
 
                             If strCode <> "" Then
                                 rngWork = xlFirst.Range(strDecord)
-                                xlInt = rngWork.Interior
-                                xlInt.Color = RGB(214, 214, 214)
-                                ReleaseCOMObject(xlInt)
+                                xlInterior = rngWork.Interior
+                                xlInterior.Color = RGB(214, 214, 214)
+                                ReleaseCOMObject(xlInterior)
                                 ReleaseCOMObject(rngWork)
                             End If
                         End If
@@ -507,9 +507,9 @@ Partial Module Module6
                             AddCheckResult(gstrFile, xlSheetKih.Name, strHyoName & "の" & strKomoku & "項目が未入力です。")
 
                             rngWork = xlSheetKih.Range(strCodeRange)
-                            xlInt = rngWork.Interior
-                            xlInt.Color = RGB(255, 255, 0) '未入力エラー
-                            ReleaseCOMObject(xlInt)
+                            xlInterior = rngWork.Interior
+                            xlInterior.Color = RGB(255, 255, 0) '未入力エラー
+                            ReleaseCOMObject(xlInterior)
                             ReleaseCOMObject(rngWork)
 
                             ' Counts per table index gintHyoIdx, one per field that fails.
@@ -525,9 +525,9 @@ Partial Module Module6
                             ' An off-code error colours the decode cell, since that is where the
                             ' code text appears.
                             rngWork = xlSheetKih.Range(strDecord)
-                            xlInt = rngWork.Interior
-                            xlInt.Color = RGB(151, 255, 151) 'オフコードエラー
-                            ReleaseCOMObject(xlInt)
+                            xlInterior = rngWork.Interior
+                            xlInterior.Color = RGB(151, 255, 151) 'オフコードエラー
+                            ReleaseCOMObject(xlInterior)
                             ReleaseCOMObject(rngWork)
 
                             gtypeDataChk(gintHyoIdx).CodeFlg = gtypeDataChk(gintHyoIdx).CodeFlg + 1
@@ -540,9 +540,9 @@ Partial Module Module6
                             AddCheckResult(gstrFile, xlSheetKih.Name, strHyoName & "の" & strKomoku & "項目の桁数がオーバーしています。")
 
                             rngWork = xlSheetKih.Range(strCodeRange)
-                            xlInt = rngWork.Interior
-                            xlInt.Color = RGB(255, 128, 128) '桁数エラー
-                            ReleaseCOMObject(xlInt)
+                            xlInterior = rngWork.Interior
+                            xlInterior.Color = RGB(255, 128, 128) '桁数エラー
+                            ReleaseCOMObject(xlInterior)
                             ReleaseCOMObject(rngWork)
 
                             gtypeDataChk(gintHyoIdx).SizeFlg = gtypeDataChk(gintHyoIdx).SizeFlg + 1
@@ -556,9 +556,9 @@ Partial Module Module6
                             AddCheckResult(gstrFile, xlSheetKih.Name, strHyoName & "の" & strKomoku & "項目の入力が標記形式と違います。")
 
                             rngWork = xlSheetKih.Range(strCodeRange)
-                            xlInt = rngWork.Interior
-                            xlInt.Color = RGB(128, 255, 255) 'タイプエラー
-                            ReleaseCOMObject(xlInt)
+                            xlInterior = rngWork.Interior
+                            xlInterior.Color = RGB(128, 255, 255) 'タイプエラー
+                            ReleaseCOMObject(xlInterior)
                             ReleaseCOMObject(rngWork)
 
                             gtypeDataChk(gintHyoIdx).TypeFlg = gtypeDataChk(gintHyoIdx).TypeFlg + 1
@@ -609,7 +609,7 @@ Partial Module Module6
 
             ReleaseCOMObject(shpPic)
             ReleaseCOMObject(shpsPic)
-            ReleaseCOMObject(xlInt)
+            ReleaseCOMObject(xlInterior)
             ReleaseCOMObject(rngWork)
 
             '2020/11/11 追加開始>>>

@@ -16,7 +16,7 @@ Partial Module Module6
                                  ByVal intCnt As Integer, ByVal intOya As Integer) As Boolean
         Dim xlWork As Excel.Worksheet = Nothing
         Dim rngWork As Excel.Range = Nothing
-        Dim xlInt As Excel.Interior = Nothing
+        Dim xlInterior As Excel.Interior = Nothing
         Dim qd As DAO.QueryDef
         Dim rsData As DAO.Recordset = Nothing
         Dim rsRec As DAO.Recordset = Nothing
@@ -175,9 +175,9 @@ Partial Module Module6
                                         gblnOutErrFlg = True
 
                                         rngWork = xlWork.Range(strCodeRange)
-                                        xlInt = rngWork.Interior
-                                        xlInt.Color = RGB(255, 128, 128) '桁数エラー
-                                        ReleaseCOMObject(xlInt)
+                                        xlInterior = rngWork.Interior
+                                        xlInterior.Color = RGB(255, 128, 128) '桁数エラー
+                                        ReleaseCOMObject(xlInterior)
                                         ReleaseCOMObject(rngWork)
                                         strFlg = ""
                                     ElseIf strCode <> "" And strData <> "" Then
@@ -373,7 +373,7 @@ Partial Module Module6
             If rsKo IsNot Nothing Then
                 rsKo.Close() : rsKo = Nothing
             End If
-            ReleaseCOMObject(xlInt)
+            ReleaseCOMObject(xlInterior)
             ReleaseCOMObject(rngWork)
             ReleaseCOMObject(xlWork)
         End Try
