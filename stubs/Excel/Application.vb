@@ -51,7 +51,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Closes every workbook still open, without saving.</summary>
         Public Sub Quit()
-            For Each wb As Workbook In mWorkbooks.Open_.ToArray()
+            For Each wb As Workbook In mWorkbooks.OpenBooks.ToArray()
                 wb.Close(False)
             Next
         End Sub
@@ -59,7 +59,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Workbooks
         Private ReadOnly mApp As Application
-        Friend ReadOnly Open_ As New List(Of Workbook)
+        Friend ReadOnly OpenBooks As New List(Of Workbook)
 
         Friend Sub New(app As Application)
             mApp = app
@@ -68,7 +68,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Reads the .xls or .xlsx file into memory; the file itself is not held open.</summary>
         Public Function Open(Filename As String) As Workbook
             Dim wb As New Workbook(mApp, Filename)
-            Open_.Add(wb)
+            OpenBooks.Add(wb)
             Return wb
         End Function
     End Class
@@ -83,7 +83,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>The window of the open workbook whose file has this name (any case).</summary>
         Default Public ReadOnly Property Item(Index As Object) As Window
             Get
-                For Each wb As Workbook In mWorkbooks.Open_
+                For Each wb As Workbook In mWorkbooks.OpenBooks
                     If String.Equals(System.IO.Path.GetFileName(wb.SourcePath), CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return wb.Window
                 Next
                 Throw New System.Runtime.InteropServices.COMException("Invalid index.", &H8002000B)

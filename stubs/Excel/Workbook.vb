@@ -46,7 +46,7 @@ Namespace Microsoft.Office.Interop.Excel
             If SaveChanges IsNot Nothing AndAlso Not TypeOf SaveChanges Is System.Reflection.Missing AndAlso CBool(SaveChanges) Then
                 Write(SourcePath)
             End If
-            App.Workbooks.Open_.Remove(Me)
+            App.Workbooks.OpenBooks.Remove(Me)
         End Sub
 
         ''' <summary>Writes the text of every visible sheet to a PDF file (see PdfExport.vb).</summary>
