@@ -1,6 +1,6 @@
 ' Stand-in for the event argument classes and handler delegates of the ImageKit7 image ActiveX
 ' control (AxIMAGEKIT7Lib._IImageKitEvents_*). The program reads no field of them; they exist so
-' that 001_AxImageKitArray can forward every event.
+' that AxImageKitArray can forward every event.
 
 Namespace AxIMAGEKIT7Lib
 
