@@ -133,7 +133,7 @@ Partial Public Class frmDataOutCheck
 
             xlBooks = xlApp.Workbooks
             xlBook1 = xlBooks.Open(strFileName)
-            xlSheets = DirectCast(xlBook1.Worksheets, Microsoft.Office.Interop.Excel.Sheets)
+            xlSheets = xlBook1.Worksheets
             ws = DirectCast(xlSheets.Item("チェック結果総括"), Microsoft.Office.Interop.Excel.Worksheet)
 
             ' The text always ends with vbCrLf, so the last element is an empty string and one
@@ -143,7 +143,7 @@ Partial Public Class frmDataOutCheck
 
             For i As Integer = 0 To strKekkaArray.Length - 1
 
-                rng = DirectCast(ws.Range("A" & i + 1), Microsoft.Office.Interop.Excel.Range)
+                rng = ws.Range("A" & i + 1)
                 rng.Value = strKekkaArray(i)
                 fnt = rng.Font
                 ' Font size is chosen by matching the exact title strings built in Load. Changing
