@@ -159,7 +159,6 @@ Partial Friend Class frmImageMount
     End Sub
     Public Function MakeFolder(ByRef sKind As String) As String
         Dim FSO As New Scripting.FileSystemObject
-        Dim sPath As String = ""
         With FSO
             ' Each level is created in turn because FileSystemObject.CreateFolder does not create
             ' missing parent folders.
@@ -184,8 +183,7 @@ Partial Friend Class frmImageMount
             If Not .FolderExists(sFolder) Then
                 .CreateFolder(sFolder)
             End If
-            sPath = sFolder
-            Return sPath
+            Return sFolder
         End With
     End Function
     'SQL文字列リテラル用に単一引用符をエスケープする
