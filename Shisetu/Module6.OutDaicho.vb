@@ -295,25 +295,20 @@ Partial Module Module6
                         xlSheet_New2.Protect("<SHEET_PASSWORD>")
                         ReleaseCOMObject(xlSheet_New2)
                     Next
-                    Try
-                        xlSheet_New2 = xlSheets_New2.Item(1)
-                        xlSheet_New2.Select()
-                        'セレクト状態にしないと常にシート1のA1がアクティブにならない不具合があるため対応
-                        xlRange_New2 = xlSheet_New2.Range("A1")
-                        xlRange_New2.Select()
-                        ReleaseCOMObject(xlRange_New2)
+                    xlSheet_New2 = xlSheets_New2.Item(1)
+                    xlSheet_New2.Select()
+                    'セレクト状態にしないと常にシート1のA1がアクティブにならない不具合があるため対応
+                    xlRange_New2 = xlSheet_New2.Range("A1")
+                    xlRange_New2.Select()
+                    ReleaseCOMObject(xlRange_New2)
 
-                        ReleaseCOMObject(xlSheet_New2)
+                    ReleaseCOMObject(xlSheet_New2)
 
-                        '別名保存（ファイル作成）
-                        b_XlBook2.SaveAs(strOutPath)
+                    '別名保存（ファイル作成）
+                    b_XlBook2.SaveAs(strOutPath)
 
-                        '終了処理
-                        b_XlBook2.Close()
-
-                    Catch ex As Exception
-                        Throw
-                    End Try
+                    '終了処理
+                    b_XlBook2.Close()
 
 
                     m_XlAppExcel2.ScreenUpdating = True

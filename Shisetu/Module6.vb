@@ -379,20 +379,15 @@ Partial Module Module6
 
                     ' A failure to protect or save stops the run and is reported by the outer
                     ' handler.
-                    Try
-                        For Each objSheet In objSheets
-                            objSheet.Protect("lorsato")
-                            ReleaseCOMObject(objSheet)
-                        Next
+                    For Each objSheet In objSheets
+                        objSheet.Protect("lorsato")
+                        ReleaseCOMObject(objSheet)
+                    Next
 
-                        CType(objSheets.Item(1), Excel.Worksheet).Select()
+                    CType(objSheets.Item(1), Excel.Worksheet).Select()
 
-                        objBook.SaveAs(strValue)
-                        objBook.Close()
-
-                    Catch ex As Exception
-                        Throw
-                    End Try
+                    objBook.SaveAs(strValue)
+                    objBook.Close()
 
                     objApp.ScreenUpdating = True
 
