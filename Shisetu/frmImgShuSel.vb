@@ -306,14 +306,8 @@ Friend Class frmImgShuSel
 
         Catch ex As Exception
             ' Closing each database also closes the recordsets still open on it.
-            Try
-                Call pPrCloseDB()
-            Catch
-            End Try
-            Try
-                Call pSisetuCloseDB()
-            Catch
-            End Try
+            Call pPrCloseDB()
+            Call pSisetuCloseDB()
             MsgBox("画像設定：施設一覧表作成でエラーが発生しました。 (" + ex.Message + ")", MsgBoxStyle.Critical)
         End Try
 
