@@ -46,10 +46,6 @@ Friend Class frmImageSet
             GetZumenTbl(gtImgSel.tKosh)
 
             '項目ワークテーブルの作成
-            DataGridView1.RowCount = 10
-            ' SetSpread clears rows 0 to 9 by index, so each grid needs at least ten rows before
-            ' it runs.
-            DataGridView2.RowCount = 10
             SetSpread()
 
             Dim IniFile As IniAccess
