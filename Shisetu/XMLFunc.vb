@@ -545,7 +545,7 @@ Module XMLFunc
 	'
 	' 文字列を切り出します
 	'
-	Function AnsMidb(ByVal sStr As String, ByVal lIti As Integer, Optional ByVal lKazu As Integer = 0) As String
+	Function AnsMidb(ByVal sStr As String, ByVal lIti As Integer, Optional ByVal lKazu As Integer? = Nothing) As String
 		
 		If IsNothing(lKazu) Then
 			AnsMidb = VBStrings.MidB(sStr, lIti)
