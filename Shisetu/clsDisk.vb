@@ -658,7 +658,7 @@ Friend Class clsDisk
     '--------------------------------------------------------------------------------------
     Public Function mGetDiskOffFreeSpace(ByVal strDstDriveName As String, _
                                   Optional ByVal enumOff As GENUMDISKFREESPACE = clsDisk.GENUMDISKFREESPACE.eDriveFreeBytes _
-                                    ) As Integer
+                                    ) As Long
 
         ' Returns free space in the unit chosen by enumOff. Example: 1,000 free clusters of 8
         ' sectors of 512 bytes give 8,000 sectors or 4,096,000 bytes.
@@ -667,17 +667,17 @@ Friend Class clsDisk
         Dim lngTtoalNumberOfClusters As Integer
         Dim lngSectorsPerCluster As Integer
         Dim lngBytesPerSector As Integer
-        Dim lngReturn As Integer
+        Dim lngReturn As Long
 
         lngRet = GetDiskFreeSpace(strDstDriveName, lngSectorsPerCluster, lngBytesPerSector, lngNumberOfFreeClusters, lngTtoalNumberOfClusters)
 
         Select Case enumOff
             Case GENUMDISKFREESPACE.eDriveFreeBytes
-                lngReturn = lngNumberOfFreeClusters * lngSectorsPerCluster * lngBytesPerSector
+                lngReturn = CLng(lngNumberOfFreeClusters) * lngSectorsPerCluster * lngBytesPerSector
             Case GENUMDISKFREESPACE.eDriveFreeClusters
                 lngReturn = lngNumberOfFreeClusters
             Case GENUMDISKFREESPACE.eDriveFreeSector
-                lngReturn = lngNumberOfFreeClusters * lngSectorsPerCluster
+                lngReturn = CLng(lngNumberOfFreeClusters) * lngSectorsPerCluster
         End Select
 
         mGetDiskOffFreeSpace = lngReturn
@@ -694,7 +694,7 @@ Friend Class clsDisk
     '--------------------------------------------------------------------------------------
     Public Function mGetDiskTotalFreeSpace(ByVal strDstDriveName As String, _
                                     Optional ByVal enumOff As GENUMDISKFREESPACE = clsDisk.GENUMDISKFREESPACE.eDriveFreeBytes _
-                                        ) As Integer
+                                        ) As Long
         ' Uses the same units and formula as mGetDiskOffFreeSpace, but from the total cluster
         ' count instead of the free one.
         Dim lngRet As Integer
@@ -702,17 +702,17 @@ Friend Class clsDisk
         Dim lngTtoalNumberOfClusters As Integer
         Dim lngSectorsPerCluster As Integer
         Dim lngBytesPerSector As Integer
-        Dim lngReturn As Integer
+        Dim lngReturn As Long
 
         lngRet = GetDiskFreeSpace(strDstDriveName, lngSectorsPerCluster, lngBytesPerSector, lngNumberOfFreeClusters, lngTtoalNumberOfClusters)
 
         Select Case enumOff
             Case GENUMDISKFREESPACE.eDriveFreeBytes
-                lngReturn = lngTtoalNumberOfClusters * lngSectorsPerCluster * lngBytesPerSector
+                lngReturn = CLng(lngTtoalNumberOfClusters) * lngSectorsPerCluster * lngBytesPerSector
             Case GENUMDISKFREESPACE.eDriveFreeClusters
                 lngReturn = lngTtoalNumberOfClusters
             Case GENUMDISKFREESPACE.eDriveFreeSector
-                lngReturn = lngTtoalNumberOfClusters * lngSectorsPerCluster
+                lngReturn = CLng(lngTtoalNumberOfClusters) * lngSectorsPerCluster
         End Select
         mGetDiskTotalFreeSpace = lngReturn
     End Function
