@@ -1422,6 +1422,8 @@ nextMago:
 											sSeri2 = ConvStr(RsDat2.Fields("整理番号２").Value)
 											
 											'下表も上表に含め、項目を設定する
+											' Taken again, since a grandchild table may have reset strFields.
+											Call pChkFields(RsDat2, strFields)
 											Call SetF1TextItiran(RsDat2, objsheet, strFields, intCount2, gsKoSisetuName(intCount4))
 											intCount2 = intCount2 + 1
 											pGetMagoHyoTable(gprDB, gsKoTableName(intCount4), gsKoKousyuName(intCount4))

@@ -200,6 +200,29 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ListChildRowAfterGrandchildrenKeepsItsOwnColumns()
+        Dim dir As String = TestApp.Init()
+        Koji(dir, "K001", "国道1号橋梁補修工事")
+        Bridge(dir & "\施設情報.mdb", "K001", 1, 1, 2, 2, 1)
+        ' A superstructure table with a 名称 column, which the span table lacks.
+        TestApp.Sql(dir & "\施設情報.mdb", "ALTER TABLE D015橋梁上部工 ADD COLUMN 名称 TEXT")
+        For c As Integer = 1 To 2
+            TestApp.Sql(dir & "\施設情報.mdb", "UPDATE D015橋梁上部工 SET 名称 = '上部工" & c & "' WHERE 構造体番号 = '" & c & "'")
+        Next
+        Dim top As frmTop = Start(dir)
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.DataGridView1.Item(0, 0).Value = True
+        Print2(top, False, True, False)
+
+        Dim wb As NPOI.SS.UserModel.IWorkbook = Preview()
+        Assert.Equal("A6=橋梁上部工 B6=B-1 C6=上部工1 E6=○ G6=10 H6=現道", Line(wb, "一覧表 (2)", 6))
+        Assert.Equal("A7=橋梁径間 B7=B-1 D7=○ G7=10 H7=現道", Line(wb, "一覧表 (2)", 7))
+        Assert.Equal("A8=橋梁上部工 B8=B-1 C8=上部工2 E8=○ G8=10 H8=現道", Line(wb, "一覧表 (2)", 8))
+        main.Close()
+        top.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub NoReportMadeEndsInThePrintError()
         Dim dir As String = TestApp.Init()
         Koji(dir, "K003", "歩道橋工事")
