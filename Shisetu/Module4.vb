@@ -2028,8 +2028,8 @@ nextMago:
 																ReleaseCOMObject(xlRange)
 																
 																sSisetuName = ""
-																' At the grandchild level the label keeps the full
-																' 入力時項目名 of a Ｃ item.
+																' As at the parent and child levels, the label of a Ｃ item
+																' is its 入力時項目名 without the last five characters.
 																If Right(ConvStr(RSKomoku3.Fields(0).Value), 1) = "Ｃ" Then
 																	
 																	sKomokuName = ConvStr(RSKomoku3.Fields(0).Value)
@@ -2039,6 +2039,8 @@ nextMago:
 																		sSisetuName = getDBStr(RsDat3.Fields(sCall))
 																		sSisetuName = sSisetu & Space(2) & sSisetuName
 																	End If
+																	sKomokuName = ConvStr(RSKomoku3.Fields(1).Value)
+																	sCall = Mid(sKomokuName, 1, Len(sKomokuName) - 5)
 																	
 																Else
 																	sCall = ConvStr(RSKomoku3.Fields(1).Value)

@@ -223,6 +223,25 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub DetailLabelsAGrandchildCodeItemByItsInputName()
+        Dim dir As String = TestApp.Init()
+        Koji(dir, "K001", "国道1号橋梁補修工事")
+        Bridge(dir & "\施設情報.mdb", "K001", 1, 1, 2, 1, 1)
+        ' The span's code item named otherwise than its column.
+        TestApp.Sql(dir & "\83_ﾊﾟﾗﾒｰﾀ_施設情報業者.mdb", "UPDATE komoku SET 入力時項目名 = '径間工事区分（コード）' WHERE ＤＢ表名 = 'D017橋梁径間' AND ＤＢ項目名 = '工事区分Ｃ'")
+        Dim top As frmTop = Start(dir)
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.DataGridView1.Item(0, 0).Value = True
+        Print2(top, False, False, True)
+
+        Dim wb As NPOI.SS.UserModel.IWorkbook = Preview()
+        Assert.Equal("A7=3 B7=支間長 C7=20.5 D7=m", Line(wb, "詳細表 (4)", 7))
+        Assert.Equal("A8=4 B8=径間工事区分 C8=1  新設", Line(wb, "詳細表 (4)", 8))
+        main.Close()
+        top.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub NoReportMadeEndsInThePrintError()
         Dim dir As String = TestApp.Init()
         Koji(dir, "K003", "歩道橋工事")
