@@ -1422,6 +1422,8 @@ nextMago:
 											sSeri2 = ConvStr(RsDat2.Fields("整理番号２").Value)
 											
 											'下表も上表に含め、項目を設定する
+											' Taken again, since a grandchild table may have reset strFields.
+											Call pChkFields(RsDat2, strFields)
 											Call SetF1TextItiran(RsDat2, objsheet, strFields, intCount2, gsKoSisetuName(intCount4))
 											intCount2 = intCount2 + 1
 											pGetMagoHyoTable(gprDB, gsKoTableName(intCount4), gsKoKousyuName(intCount4))
@@ -2026,8 +2028,8 @@ nextMago:
 																ReleaseCOMObject(xlRange)
 																
 																sSisetuName = ""
-																' At the grandchild level the label keeps the full
-																' 入力時項目名 of a Ｃ item.
+																' As at the parent and child levels, the label of a Ｃ item
+																' is its 入力時項目名 without the last five characters.
 																If Right(ConvStr(RSKomoku3.Fields(0).Value), 1) = "Ｃ" Then
 																	
 																	sKomokuName = ConvStr(RSKomoku3.Fields(0).Value)
@@ -2037,6 +2039,8 @@ nextMago:
 																		sSisetuName = getDBStr(RsDat3.Fields(sCall))
 																		sSisetuName = sSisetu & Space(2) & sSisetuName
 																	End If
+																	sKomokuName = ConvStr(RSKomoku3.Fields(1).Value)
+																	sCall = Mid(sKomokuName, 1, Len(sKomokuName) - 5)
 																	
 																Else
 																	sCall = ConvStr(RSKomoku3.Fields(1).Value)
