@@ -55,11 +55,14 @@ Friend Class frmImageThumb
 	Private Function DelImage(ByRef intImgKbn As Short) As Object
 
 
-		' The file is only queued here. It is removed from disk in pbSet_Click, so going back
-		' without registering leaves it in place.
-		ReDim Preserve mstrDelPath(mintDelIdx)
-		mstrDelPath(mintDelIdx) = mstrFilePath & "\" & mstrFileName
-		mintDelIdx = mintDelIdx + 1
+		' Only a file in the working folder is queued; a dropped file not yet registered is the
+		' user's own and stays. It is removed from disk in pbSet_Click, so going back without
+		' registering leaves it in place.
+		If mstrFilePath = MakeFolder(CStr(intImgKbn)) Then
+			ReDim Preserve mstrDelPath(mintDelIdx)
+			mstrDelPath(mintDelIdx) = mstrFilePath & "\" & mstrFileName
+			mintDelIdx = mintDelIdx + 1
+		End If
 		
         ImageKitThumb1(intImgKbn).Delete(mintImgNumber)
 

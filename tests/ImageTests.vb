@@ -163,6 +163,10 @@ Public Class ImageTests
                                                                         Drop(view, Picture(dir, "DRAW3.JPG", Drawing.Color.Navy))
                                                                         view.SelectImage(2)
                                                                         Press(view, Keys.Delete)
+                                                                        ' A file dropped and deleted again before registering.
+                                                                        Drop(view, Picture(dir, "DRAW4.JPG", Drawing.Color.Navy))
+                                                                        view.SelectImage(3)
+                                                                        Press(view, Keys.Delete)
                                                                         t.pbSet.PerformClick()
                                                                     End Sub)
         ImageSet(top, Sub(s)
@@ -174,6 +178,8 @@ Public Class ImageTests
         Assert.Equal("DRAW1.JPG,DRAW3.JPG", listed)
         Assert.Equal("DRAW1.JPG;DRAW3.JPG", Rows(dir, "SELECT ファイル名 FROM IMAGE WHERE 種別=1 ORDER BY ファイル名"))
         Assert.Equal({"DRAW1.JPG", "DRAW3.JPG"}, Directory.GetFiles(dir & "/TEMP/K001/D010/B001202400011").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
+        ' The user's own file stays where it was.
+        Assert.True(File.Exists(Path.Combine(dir, "src", "DRAW4.JPG")))
         Assert.Empty(Ui.Messages)
         Finish(top)
     End Sub
