@@ -173,8 +173,10 @@ Friend Class frmImageThumb
             End If
 
             ' Mid drops the leading comma, e.g. "'A.JPG' ,'B.JPG' ". Rows whose file is still in
-            ' the viewer are kept.
-            Sql = Sql & " AND [ファイル名] NOT IN (" & Mid(strFName, 2) & ")"
+            ' the viewer are kept; with the viewer empty every row of the kind goes.
+            If strFName <> "" Then
+                Sql = Sql & " AND [ファイル名] NOT IN (" & Mid(strFName, 2) & ")"
+            End If
 
 			pSisetuDB.Execute(Sql)
 		End If
