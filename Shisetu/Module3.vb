@@ -524,14 +524,15 @@ ChkError:
                 gSisetuDB.Execute(wSql)
 
                 ' Image folders are named 附図対応番号 + 整理番号１ + "1" or "2" under TEMP\工事番号\工種番号. "?" is
-                ' replaced by "_" because it cannot appear in a Windows path.
-                If fsTest.FolderExists( _
+                ' replaced by "_" because it cannot appear in a Windows path. They are renamed only when
+                ' the 附図対応番号 changes.
+                If gtypeTourokuKey.FuzuNo <> gtypeSisetuKey.FuzuNo And fsTest.FolderExists( _
                         ConvStr(Replace(gsAppFPath & "\TEMP\" & gtypeSisetuKey.kojiNo & "\" & _
                          gsOyaKousyuName(giOyaPos) & "\" & gtypeSisetuKey.FuzuNo & gtypeSisetuKey.Seri1 & "1", "?", "_"))) _
                 Then
 
                     ' FileSystemObject.MoveFolder raises an error when the destination already
-                    ' exists.
+                    ' exists or is the source itself.
                     fsTest.MoveFolder( _
                         ConvStr(Replace(gsAppFPath & "\TEMP\" & gtypeSisetuKey.kojiNo & "\" & _
                          gsOyaKousyuName(giOyaPos) & "\" & gtypeSisetuKey.FuzuNo & gtypeSisetuKey.Seri1 & "1", "?", "_")), _
@@ -539,7 +540,7 @@ ChkError:
                                  gsOyaKousyuName(giOyaPos) & "\" & gtypeTourokuKey.FuzuNo & _
                                  gtypeSisetuKey.Seri1 & "1", "?", "_")))
                 End If
-                If fsTest.FolderExists(ConvStr(Replace(gsAppFPath & "\TEMP\" & gtypeSisetuKey.kojiNo & "\" & _
+                If gtypeTourokuKey.FuzuNo <> gtypeSisetuKey.FuzuNo And fsTest.FolderExists(ConvStr(Replace(gsAppFPath & "\TEMP\" & gtypeSisetuKey.kojiNo & "\" & _
                          gsOyaKousyuName(giOyaPos) & "\" & gtypeSisetuKey.FuzuNo & gtypeSisetuKey.Seri1 & "2", "?", "_"))) _
                 Then
 

@@ -347,4 +347,21 @@ Public Class FacilityEntryTests
         Assert.Equal(0, left)
         Assert.True(MyProject.Forms.frmMain.Enabled)
     End Sub
+
+    <Fact>
+    Public Sub ABridgeWithImagesSavedAgainWithTheSame附図対応番号KeepsThem()
+        Dim dir As String = Koji()
+        TestApp.Sql(dir & Facility, Bridge("20240001", "NULL"))
+        TestApp.Sql(dir & Facility, "INSERT INTO IMAGE VALUES ('K001', 'D010', NULL, '20240001', 1, 'DRAW1.JPG')")
+        Directory.CreateDirectory(dir & "/TEMP/K001/D010/202400011")
+        File.WriteAllText(dir & "/TEMP/K001/D010/202400011/DRAW1.JPG", "")
+        Dim e As frmShisetuSet2 = OpenBridge("20240001")
+        Enter(e.spShubetuSakusei, "橋長", "130")
+        e.cbDataSave.PerformClick()
+        e.Close()
+        Assert.Equal(130.0, TestApp.Sql(dir & Facility, "SELECT 橋長 FROM D010橋梁").Fields(0).Value)
+        Assert.Equal("DRAW1.JPG", TestApp.Sql(dir & Facility, "SELECT ファイル名 FROM IMAGE WHERE 附図対応番号 IS NULL").Fields(0).Value)
+        Assert.True(File.Exists(dir & "/TEMP/K001/D010/202400011/DRAW1.JPG"))
+        Assert.Equal({"データを登録します。よろしいですか。", "データの登録は完了しましたが、続けてデータの修正が行えます。"}, Ui.Messages)
+    End Sub
 End Class
