@@ -55,11 +55,14 @@ Friend Class frmImageThumb
 	Private Function DelImage(ByRef intImgKbn As Short) As Object
 
 
-		' The file is only queued here. It is removed from disk in pbSet_Click, so going back
-		' without registering leaves it in place.
-		ReDim Preserve mstrDelPath(mintDelIdx)
-		mstrDelPath(mintDelIdx) = mstrFilePath & "\" & mstrFileName
-		mintDelIdx = mintDelIdx + 1
+		' Only a file in the working folder is queued; a dropped file not yet registered is the
+		' user's own and stays. It is removed from disk in pbSet_Click, so going back without
+		' registering leaves it in place.
+		If mstrFilePath = MakeFolder(CStr(intImgKbn)) Then
+			ReDim Preserve mstrDelPath(mintDelIdx)
+			mstrDelPath(mintDelIdx) = mstrFilePath & "\" & mstrFileName
+			mintDelIdx = mintDelIdx + 1
+		End If
 		
         ImageKitThumb1(intImgKbn).Delete(mintImgNumber)
 
@@ -170,8 +173,10 @@ Friend Class frmImageThumb
             End If
 
             ' Mid drops the leading comma, e.g. "'A.JPG' ,'B.JPG' ". Rows whose file is still in
-            ' the viewer are kept.
-            Sql = Sql & " AND [ファイル名] NOT IN (" & Mid(strFName, 2) & ")"
+            ' the viewer are kept; with the viewer empty every row of the kind goes.
+            If strFName <> "" Then
+                Sql = Sql & " AND [ファイル名] NOT IN (" & Mid(strFName, 2) & ")"
+            End If
 
 			pSisetuDB.Execute(Sql)
 		End If
