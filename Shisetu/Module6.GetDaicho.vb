@@ -204,9 +204,9 @@ Partial Module Module6
                         rs.MoveFirst()
                     Next
 
-                    s所在地自 = ConvStr(grid1.Item(3, j1 - 1).Value)
-                    s工事区分 = ConvStr(grid1.Item(11, j1 - 1).Value)
-                    s現旧区分 = ConvStr(grid1.Item(9, j1 - 1).Value)
+                    s所在地自 = ConvStr(grid1.Item(3, j1 - intSaiSu - 1).Value)
+                    s工事区分 = ConvStr(grid1.Item(11, j1 - intSaiSu - 1).Value)
+                    s現旧区分 = ConvStr(grid1.Item(9, j1 - intSaiSu - 1).Value)
 
                     grid1.Item(2, j1 - intSaiSu - 1).Value = s現旧区分
                     grid1.Item(1, j1 - intSaiSu - 1).Value = ConvStr(rs.Fields("工種名").Value)
