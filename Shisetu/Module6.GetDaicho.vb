@@ -219,12 +219,13 @@ Partial Module Module6
                     gintErrWriteFlg = 1
                     kButton = MsgBox("道路台帳の『" & gstrDaichoFileName(j1) & "』には『" & str_Renamed & "』シートが" & "存在しませんでした。" & vbLf & "処理を続けますか？" & vbLf & vbLf & "この『" & gstrDaichoFileName(j1) & "』を読み飛ばし、処理を続ける場合は「はい」、" & vbLf & "直前までの読み込み結果を表示する場合は「いいえ」、" & vbLf & "前の画面に戻る場合は「キャンセル」をクリックしてください。", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel, vbNullString)
 
-                    ' Yes skips this file and goes on. No shuts Excel and returns False. Cancel
-                    ' leaves the loop and goes on to trim the rows read so far, then returns True.
+                    ' Yes skips this file and goes on. Cancel shuts Excel and returns False, so the
+                    ' list closes. No leaves the loop and goes on to trim the rows read so far, then
+                    ' returns True.
                     Select Case kButton
                         Case MsgBoxResult.Yes
                             intSaiSu = intSaiSu + 1
-                        Case MsgBoxResult.No
+                        Case MsgBoxResult.Cancel
                             intSaiSu = intSaiSu + 1
                             objWorkbook.Close()
                             objXls.Application.Quit()
@@ -239,7 +240,7 @@ Partial Module Module6
                             GetDaicho = False
                             '処理中止時はログ書込は行わない
                             Exit Function
-                        Case MsgBoxResult.Cancel
+                        Case MsgBoxResult.No
                             Exit For
                     End Select
                 End If
@@ -270,7 +271,7 @@ Partial Module Module6
             grid1.Columns(11).Visible = False
 
             ' j1 goes past the last index only when the loop ran to the end. It is lower when
-            ' Cancel left it early.
+            ' No left it early.
             If j1 > intMaxCellCount - 1 Then
                 If intMaxCellCount > intSaiSu Then
                     Erase gstrDaichoFileName
