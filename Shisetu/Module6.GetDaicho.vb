@@ -82,7 +82,7 @@ Partial Module Module6
             objWorkbooks = objXls.Workbooks
 
             ' Index 0 of gstrDaichoFileName is never read; files start at 1, which is why the
-            ' progress maximum and the final row count use Count - 1.
+            ' progress maximum and the final row count subtract 1.
             For j1 = 1 To intMaxCellCount - 1
                 frmDaichouOut.progressbar1.Value = j1
 
@@ -261,7 +261,7 @@ Partial Module Module6
             objXls.Quit()
             Call ReleaseCOMObject(objXls)
             '定義した行列数を実際の件数に合わせる
-            grid1.RowCount = intMaxCellCount - intSaiSu - 1
+            grid1.RowCount = j1 - intSaiSu - 1
 
             ' Columns 10 and 11 hold raw codes. These and columns 8 and 9 are kept for processing
             ' but hidden.

@@ -299,4 +299,52 @@ Public Class LedgerTests
         MyProject.Forms.frmDaichouOut.Dispose()
         main.Close()
     End Sub
+
+    ''' <summary>
+    ''' The bridge ledgers of the folder listed by 道路台帳読込, the prompts answered with answer: each
+    ''' row as 整理番号|整理番号１, or "closed" when the list did not open. The list is complete once its
+    ''' columns from 9 on are hidden; until then it is read on a later tick.
+    ''' </summary>
+    Private Shared Function Listed(ByVal answer As DialogResult) As String
+        Dim rows As String = "closed"
+        Dim list As Action(Of Form) = Nothing
+        list = Sub(f)
+                   Dim d As frmDaichouIn = DirectCast(f, frmDaichouIn)
+                   If d.DataGridView1.ColumnCount < 12 OrElse d.DataGridView1.Columns(9).Visible Then
+                       Ui.Handlers("frmDaichouIn") = list
+                       Return
+                   End If
+                   rows = String.Join(" ", Enumerable.Range(0, d.DataGridView1.RowCount).Select(Function(r) d.DataGridView1.Item(2, r).Value & "|" & d.DataGridView1.Item(9, r).Value))
+                   f.Close()
+               End Sub
+        Ui.Answer = answer
+        gintInputDaichoFlg = 2
+        giOyaPos = 0
+        Ui.Handlers("frmDaichouOut") = Sub(f) DirectCast(f, frmDaichouOut).pbRun.PerformClick()
+        Ui.Handlers("frmDaichouIn") = list
+        MyProject.Forms.frmDaichouOut.ShowDialog()
+        MyProject.Forms.frmDaichouOut.Dispose()
+        Ui.Handlers.Remove("frmDaichouIn")
+        Return rows
+    End Function
+
+    ''' <summary>
+    ''' Three ledgers, the middle one without its 01橋梁 sheet: the prompt's はい skips it, いいえ lists
+    ''' what was read before it, キャンセル goes back.
+    ''' </summary>
+    <Fact>
+    Public Sub LedgerWithoutItsSheetIsSkippedOrEndsTheListAsAnswered()
+        Dim dir As String = Setup()
+        Bridge(dir & "\施設情報.mdb", "0020", "20240003", "NULL", "品川橋", {1})
+        Output()
+        Dim book As HSSFWorkbook = Open(dir & "/out/D010橋梁20240002.XLS")
+        book.SetSheetName(0, "橋梁")
+        Using s As FileStream = File.Create(dir & "/out/D010橋梁20240002.XLS")
+            book.Write(s)
+        End Using
+
+        Assert.Equal("20240001|20240001 20240003|20240003", Listed(DialogResult.Yes))
+        Assert.Equal("20240001|20240001", Listed(DialogResult.No))
+        Assert.Equal("closed", Listed(DialogResult.Cancel))
+    End Sub
 End Class
