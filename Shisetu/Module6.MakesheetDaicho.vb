@@ -589,10 +589,10 @@ Partial Module Module6
             End If
 
         Catch ex As Exception
-
+            Throw
         Finally
-            ' Runs after the normal close and after any exception, which is caught without further
-            ' action. Checking for Nothing and resetting to Nothing keeps a recordset from being
+            ' Runs after the normal close and after any exception, which goes on to the caller's
+            ' handler. Checking for Nothing and resetting to Nothing keeps a recordset from being
             ' closed twice.
             If Not rsHanni Is Nothing Then
                 rsHanni.Close() : rsHanni = Nothing

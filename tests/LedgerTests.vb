@@ -347,4 +347,15 @@ Public Class LedgerTests
         Assert.Equal("20240001|20240001", Listed(DialogResult.No))
         Assert.Equal("closed", Listed(DialogResult.Cancel))
     End Sub
+
+    ''' <summary>A mistyped cell address in the ledger map stops the output with its error.</summary>
+    <Fact>
+    Public Sub MistypedCellAddressStopsTheOutputWithItsError()
+        Dim dir As String = Setup()
+        TestApp.Sql(gprDBName, "UPDATE EXCELDAICHOU SET 台帳セル番地 = '9B' WHERE 表番号 = 'D010' AND ＤＢ項目名 = '名称'")
+        Output()
+
+        Assert.Equal({"道路台帳を出力します。", "台帳出力でエラーが発生しました。(Module6:OutDaicho Method 'Range' of object '_Worksheet' failed: 9B)"}, Ui.Messages)
+        Assert.False(File.Exists(dir & "/out/D010橋梁20240001.XLS"))
+    End Sub
 End Class
