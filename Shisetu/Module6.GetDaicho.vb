@@ -82,7 +82,7 @@ Partial Module Module6
             objWorkbooks = objXls.Workbooks
 
             ' Index 0 of gstrDaichoFileName is never read; files start at 1, which is why the
-            ' progress maximum and the final row count use Count - 1.
+            ' progress maximum and the final row count subtract 1.
             For j1 = 1 To intMaxCellCount - 1
                 frmDaichouOut.progressbar1.Value = j1
 
@@ -204,9 +204,9 @@ Partial Module Module6
                         rs.MoveFirst()
                     Next
 
-                    s所在地自 = ConvStr(grid1.Item(3, j1 - 1).Value)
-                    s工事区分 = ConvStr(grid1.Item(11, j1 - 1).Value)
-                    s現旧区分 = ConvStr(grid1.Item(9, j1 - 1).Value)
+                    s所在地自 = ConvStr(grid1.Item(3, j1 - intSaiSu - 1).Value)
+                    s工事区分 = ConvStr(grid1.Item(11, j1 - intSaiSu - 1).Value)
+                    s現旧区分 = ConvStr(grid1.Item(9, j1 - intSaiSu - 1).Value)
 
                     grid1.Item(2, j1 - intSaiSu - 1).Value = s現旧区分
                     grid1.Item(1, j1 - intSaiSu - 1).Value = ConvStr(rs.Fields("工種名").Value)
@@ -219,12 +219,13 @@ Partial Module Module6
                     gintErrWriteFlg = 1
                     kButton = MsgBox("道路台帳の『" & gstrDaichoFileName(j1) & "』には『" & str_Renamed & "』シートが" & "存在しませんでした。" & vbLf & "処理を続けますか？" & vbLf & vbLf & "この『" & gstrDaichoFileName(j1) & "』を読み飛ばし、処理を続ける場合は「はい」、" & vbLf & "直前までの読み込み結果を表示する場合は「いいえ」、" & vbLf & "前の画面に戻る場合は「キャンセル」をクリックしてください。", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel, vbNullString)
 
-                    ' Yes skips this file and goes on. No shuts Excel and returns False. Cancel
-                    ' leaves the loop and goes on to trim the rows read so far, then returns True.
+                    ' Yes skips this file and goes on. Cancel shuts Excel and returns False, so the
+                    ' list closes. No leaves the loop and goes on to trim the rows read so far, then
+                    ' returns True.
                     Select Case kButton
                         Case MsgBoxResult.Yes
                             intSaiSu = intSaiSu + 1
-                        Case MsgBoxResult.No
+                        Case MsgBoxResult.Cancel
                             intSaiSu = intSaiSu + 1
                             objWorkbook.Close()
                             objXls.Application.Quit()
@@ -239,7 +240,7 @@ Partial Module Module6
                             GetDaicho = False
                             '処理中止時はログ書込は行わない
                             Exit Function
-                        Case MsgBoxResult.Cancel
+                        Case MsgBoxResult.No
                             Exit For
                     End Select
                 End If
@@ -260,7 +261,7 @@ Partial Module Module6
             objXls.Quit()
             Call ReleaseCOMObject(objXls)
             '定義した行列数を実際の件数に合わせる
-            grid1.RowCount = intMaxCellCount - intSaiSu - 1
+            grid1.RowCount = j1 - intSaiSu - 1
 
             ' Columns 10 and 11 hold raw codes. These and columns 8 and 9 are kept for processing
             ' but hidden.
@@ -270,7 +271,7 @@ Partial Module Module6
             grid1.Columns(11).Visible = False
 
             ' j1 goes past the last index only when the loop ran to the end. It is lower when
-            ' Cancel left it early.
+            ' No left it early.
             If j1 > intMaxCellCount - 1 Then
                 If intMaxCellCount > intSaiSu Then
                     Erase gstrDaichoFileName
