@@ -465,12 +465,12 @@ ERROR_Renamed:
         Dim inRtn As Short
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         gtypeTourokuKey.kojiNo = gtypeSisetuKey.kojiNo
-        inRtn = pPrOpenDB() 'open database()
-        If inRtn = 1 Then
+        If Not pPrOpenDB() Then 'open database()
+            Cursor.Current = System.Windows.Forms.Cursors.Default
+            mDataSave1 = 1
             Exit Function
         End If
-        inRtn = pSisetuOpenDB() 'open database()
-        If inRtn = 1 Then
+        If Not pSisetuOpenDB() Then 'open database()
             GoTo errRtn
         End If
 
@@ -505,6 +505,7 @@ errRtn:
         inRtn = pPrCloseDB() 'Call ClosePrintDB
         Cursor.Current = System.Windows.Forms.Cursors.Default
         mDataSave1 = 1
+        Exit Function
 errRtn1:
         MsgBox("道路施設情報データベースは更新されませんでした。", MsgBoxStyle.Critical, "データ作成")
         inRtn = pPrCloseDB() 'Call ClosePrintDB
