@@ -749,8 +749,8 @@ Err_PrintPreView:
 
     End Sub
     ''' <summary>
-    ''' Returns 0 after a save and 1 when the road facility database cannot be opened or the item
-    ''' check fails. Every caller treats 1 as "stay on this screen".
+    ''' Returns 0 after a save and 1 when either database cannot be opened or the item check
+    ''' fails. Every caller treats 1 as "stay on this screen".
     ''' </summary>
     Private Function mDataSave() As Object
         Dim jj As Object = spShubetuSakusei
@@ -765,14 +765,14 @@ Err_PrintPreView:
         gtypeTourokuKey.kojiNo = gtypeSisetuKey.kojiNo
 
         '施設情報データベースオープン
-        Ret = pPrOpenDB()
-        If Ret = 1 Then
+        If Not pPrOpenDB() Then
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            mDataSave = 1
             Exit Function
         End If
 
         '道路施設情報データベースオープン
-        Ret = pSisetuOpenDB()
-        If Ret = 1 Then
+        If Not pSisetuOpenDB() Then
             GoTo OpenErr
         End If
 

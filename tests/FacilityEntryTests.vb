@@ -347,4 +347,54 @@ Public Class FacilityEntryTests
         Assert.Equal(0, left)
         Assert.True(MyProject.Forms.frmMain.Enabled)
     End Sub
+
+    ''' <summary>A save answered Yes while one database (the parameter one when pr) is a missing file: its messages.</summary>
+    Private Shared Function SaveWithout(ByVal dir As String, ByVal pr As Boolean, ByVal save As Button) As String()
+        Dim kept As String = If(pr, gprDBName, gSisetuDBName)
+        If pr Then gprDBName = dir & "\none.mdb" Else gSisetuDBName = dir & "\none.mdb"
+        Ui.Messages.Clear()
+        save.PerformClick()
+        If pr Then gprDBName = kept Else gSisetuDBName = kept
+        Return Ui.Messages.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ASaveWhileADatabaseCannotBeOpenedKeepsTheScreenAndStoresNothing()
+        Dim dir As String = Koji()
+        TestApp.Sql(dir & Facility, Bridge("20240001", "NULL"))
+        TestApp.Sql(dir & Facility, "INSERT INTO D015橋梁上部工 (工事番号, 工種番号, 整理番号１, 整理番号２, 構造体番号) VALUES ('K001', 'D010', '20240001', '0001', '1')")
+        TestApp.Sql(dir & Facility, "INSERT INTO D017橋梁径間 (工事番号, 工種番号, 整理番号１, 整理番号２, 整理番号３, 支間長) VALUES ('K001', 'D010', '20240001', '0001', '0001', 40.5)")
+        Dim ask As String = "データを登録します。よろしいですか。"
+        Dim pr As String = "パラメータDBが開けません" & vbCr & vbCr & dir & "\none.mdb"
+        Dim sisetu As String() = {ask, "道路施設情報DBが開けません(Could not find file '" & dir & "\none.mdb'.)", "道路施設情報データベースは更新されませんでした。"}
+
+        ' The bridge (frmShisetuSet2): neither failed save stores, the screen stays, and the next save stores.
+        Dim e As frmShisetuSet2 = OpenBridge("20240001")
+        Enter(e.spShubetuSakusei, "橋長", "130")
+        Assert.Equal({ask, pr}, SaveWithout(dir, True, e.cbDataSave))
+        Assert.Equal(sisetu, SaveWithout(dir, False, e.cbDataSave))
+        Assert.True(e.Visible)
+        Assert.Equal(120.5, TestApp.Sql(dir & Facility, "SELECT 橋長 FROM D010橋梁").Fields(0).Value)
+        e.cbDataSave.PerformClick()
+        e.Close()
+        Assert.Equal(130.0, TestApp.Sql(dir & Facility, "SELECT 橋長 FROM D010橋梁").Fields(0).Value)
+
+        ' Its span (frmShisetuSet) the same.
+        giOyaKoFlg = 2
+        giKoPos = 0
+        pGetMagoTableName()
+        giMagoPos = 0
+        gtypeSisetuKey.Seri2 = "0001"
+        gtypeSisetuKey.Seri3 = "0001"
+        Dim span As frmShisetuSet = MyProject.Forms.frmShisetuSet
+        span.Show()
+        Enter(span.spShubetuSakusei, "支間長", "50")
+        Assert.Equal({ask, pr}, SaveWithout(dir, True, span.cbDataSave))
+        Assert.Equal(sisetu, SaveWithout(dir, False, span.cbDataSave))
+        Assert.True(span.Visible)
+        Assert.Equal(40.5, TestApp.Sql(dir & Facility, "SELECT 支間長 FROM D017橋梁径間").Fields(0).Value)
+        span.cbDataSave.PerformClick()
+        span.Close()
+        Assert.Equal(50.0, TestApp.Sql(dir & Facility, "SELECT 支間長 FROM D017橋梁径間").Fields(0).Value)
+    End Sub
 End Class
