@@ -218,9 +218,9 @@ Module XMLFunc
 						sChoiseStr = sChoiseStr & " FROM hyo"
 						sChoiseStr = sChoiseStr & " WHERE 表番号 = '" & SqlStr(sTableName) & "'"
 						rs = gprDB.OpenRecordset(sChoiseStr, RecordsetTypeEnum.dbOpenDynaset)
-						' Tables whose 入力対象有無フラグ is not 1 get iFlg -1, and all their data rows are
-						' skipped.
-						If CInt(rs.Fields(3).Value) = 1 Then
+						' Tables whose 入力対象有無フラグ is not 1, and files whose prefix has no row in hyo,
+						' get iFlg -1, and all their data rows are skipped.
+						If Not rs.EOF AndAlso CInt(rs.Fields(3).Value) = 1 Then
 							sKoshu_no = ConvStr(rs.Fields(0).Value)
 							sTableName = ConvStr(rs.Fields(1).Value)
 							iFlg = CInt(rs.Fields(2).Value)

@@ -129,4 +129,20 @@ Public Class ImportTests
         Assert.Equal(1, Rows(dir, "既存データ履歴.mdb", "K002", "ＤＢ項目名 = '整理番号１'").Where(Function(r) r.StartsWith("D010")).Count())
         Assert.Equal({"読み込み処理が完了しました。"}, Ui.Messages)
     End Sub
+
+    <Fact>
+    Public Sub AFileOfATableTheParametersDoNotKnowIsPassedOverAndTheRestIsRead()
+        Dim dir As String = DeliveryTests.Setup()
+        Dim deliv As String = OutputXml(dir)
+        ' Beside each facility's 橋梁 file, a copy named for the 表番号 D009, which hyo does not hold.
+        For Each f As String In Directory.GetFiles(deliv, "D010*.CSV", SearchOption.AllDirectories).Where(Function(x) x.Contains("SYOGEN_O"))
+            File.Copy(f, Path.Combine(Path.GetDirectoryName(f), "D009" & Path.GetFileName(f).Substring(4)))
+        Next
+        Ui.Messages.Clear()
+
+        Read(True, Sub(d) Folder(d, deliv), Sub(p) Pick(p, -1))
+        Dim items As String = "電子納品出力有無フラグ = '1' AND ＤＢ項目名 <> '附図対応番号'"
+        Assert.Equal(Rows(dir, "施設情報.mdb", "K001", items), Rows(dir, "施設情報.mdb", "K002", items))
+        Assert.Equal({"読み込み処理が完了しました。"}, Ui.Messages)
+    End Sub
 End Class
