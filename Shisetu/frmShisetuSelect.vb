@@ -195,9 +195,10 @@ Friend Class frmShisetuSelect
 			Me.Hide()
 			If (frmShubetuSelect.ShowDialog() = Windows.Forms.DialogResult.OK) Then
 				Me.Close()
+			Else
+				Call setDatagridview()
+				Me.Show()
 			End If
-			Call setDatagridview()
-			Me.Show()
 		ElseIf giOyaKoFlg = 1 Then
 			giTurokuKoFlg = 0
 			Call pGetMagoTableName()
