@@ -162,9 +162,12 @@ Friend Class frmShubetuSelect
                 Call pPrCloseDB()
                 Call GetKoTableName()
 
-                Me.Close()
+                Me.Hide()
                 If frmDataIn.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
+                Else
+                    Me.Show()
                 End If
             End If
         Catch ex As Exception

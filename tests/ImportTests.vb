@@ -145,4 +145,40 @@ Public Class ImportTests
         Assert.Equal(Rows(dir, "施設情報.mdb", "K001", items), Rows(dir, "施設情報.mdb", "K002", items))
         Assert.Equal({"読み込み処理が完了しました。"}, Ui.Messages)
     End Sub
+
+    ''' <summary>
+    ''' 既存データ読込 of the 橋梁 row: 戻る in the folder choice shows the kinds again; a read ends them with
+    ''' OK, and the facility list that opened them is not shown again.
+    ''' </summary>
+    <Fact>
+    Public Sub BackInTheFolderChoiceOfOneKindLeadsBackToTheKindsAndAReadEndsThemWithOK()
+        Dim dir As String = DeliveryTests.Setup()
+        Dim deliv As String = OutputXml(dir)
+        Dim seen As New List(Of String)
+        MyProject.Forms.frmShubetuSelect = Nothing
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Ui.ClickCell(main.DataGridView1, 1, 1)
+        Ui.Handlers("frmShisetuSelect") = Sub(s)
+                                              DirectCast(s, frmShisetuSelect).cbTuika.PerformClick()
+                                              seen.Add("list shown " & s.Visible)
+                                              If s.Visible Then s.Close()
+                                          End Sub
+        Ui.Handlers("frmShubetuSelect") =
+            Sub(s)
+                Dim k As frmShubetuSelect = DirectCast(s, frmShubetuSelect)
+                Ui.ClickCell(k.DataGridView1, 1, 0)
+                Ui.Handlers("frmDataIn") = Sub(d) DirectCast(d, frmDataIn).pbBack.PerformClick()
+                k.cbShubetuSelect2.PerformClick()
+                seen.Add("kinds shown " & k.Visible)
+                Ui.Handlers("frmDataIn") = Sub(d) Folder(DirectCast(d, frmDataIn), deliv)
+                Ui.Handlers("frm2002_1") = Sub(p) Pick(DirectCast(p, frm2002_1), 0)
+                k.cbShubetuSelect2.PerformClick()
+                seen.Add("kinds " & k.DialogResult.ToString())
+            End Sub
+        main.cbShisetu.PerformClick()
+        main.Close()
+        Assert.Equal({"kinds shown True", "kinds OK", "list shown False"}, seen)
+        Assert.Equal({"D010橋梁|0001|1|20240001|日本橋"}, Rows(dir, "施設情報.mdb", "K002", "ＤＢ項目名 IN ('路線','現旧区分Ｃ','整理番号１','名称')").Where(Function(r) r.StartsWith("D010")))
+    End Sub
 End Class
