@@ -129,4 +129,56 @@ Public Class ImportTests
         Assert.Equal(1, Rows(dir, "既存データ履歴.mdb", "K002", "ＤＢ項目名 = '整理番号１'").Where(Function(r) r.StartsWith("D010")).Count())
         Assert.Equal({"読み込み処理が完了しました。"}, Ui.Messages)
     End Sub
+
+    <Fact>
+    Public Sub AFileOfATableTheParametersDoNotKnowIsPassedOverAndTheRestIsRead()
+        Dim dir As String = DeliveryTests.Setup()
+        Dim deliv As String = OutputXml(dir)
+        ' Beside each facility's 橋梁 file, a copy named for the 表番号 D009, which hyo does not hold.
+        For Each f As String In Directory.GetFiles(deliv, "D010*.CSV", SearchOption.AllDirectories).Where(Function(x) x.Contains("SYOGEN_O"))
+            File.Copy(f, Path.Combine(Path.GetDirectoryName(f), "D009" & Path.GetFileName(f).Substring(4)))
+        Next
+        Ui.Messages.Clear()
+
+        Read(True, Sub(d) Folder(d, deliv), Sub(p) Pick(p, -1))
+        Dim items As String = "電子納品出力有無フラグ = '1' AND ＤＢ項目名 <> '附図対応番号'"
+        Assert.Equal(Rows(dir, "施設情報.mdb", "K001", items), Rows(dir, "施設情報.mdb", "K002", items))
+        Assert.Equal({"読み込み処理が完了しました。"}, Ui.Messages)
+    End Sub
+
+    ''' <summary>
+    ''' 既存データ読込 of the 橋梁 row: 戻る in the folder choice shows the kinds again; a read ends them with
+    ''' OK, and the facility list that opened them is not shown again.
+    ''' </summary>
+    <Fact>
+    Public Sub BackInTheFolderChoiceOfOneKindLeadsBackToTheKindsAndAReadEndsThemWithOK()
+        Dim dir As String = DeliveryTests.Setup()
+        Dim deliv As String = OutputXml(dir)
+        Dim seen As New List(Of String)
+        MyProject.Forms.frmShubetuSelect = Nothing
+        Dim main As frmMain = MyProject.Forms.frmMain
+        main.Show()
+        Ui.ClickCell(main.DataGridView1, 1, 1)
+        Ui.Handlers("frmShisetuSelect") = Sub(s)
+                                              DirectCast(s, frmShisetuSelect).cbTuika.PerformClick()
+                                              seen.Add("list shown " & s.Visible)
+                                              If s.Visible Then s.Close()
+                                          End Sub
+        Ui.Handlers("frmShubetuSelect") =
+            Sub(s)
+                Dim k As frmShubetuSelect = DirectCast(s, frmShubetuSelect)
+                Ui.ClickCell(k.DataGridView1, 1, 0)
+                Ui.Handlers("frmDataIn") = Sub(d) DirectCast(d, frmDataIn).pbBack.PerformClick()
+                k.cbShubetuSelect2.PerformClick()
+                seen.Add("kinds shown " & k.Visible)
+                Ui.Handlers("frmDataIn") = Sub(d) Folder(DirectCast(d, frmDataIn), deliv)
+                Ui.Handlers("frm2002_1") = Sub(p) Pick(DirectCast(p, frm2002_1), 0)
+                k.cbShubetuSelect2.PerformClick()
+                seen.Add("kinds " & k.DialogResult.ToString())
+            End Sub
+        main.cbShisetu.PerformClick()
+        main.Close()
+        Assert.Equal({"kinds shown True", "kinds OK", "list shown False"}, seen)
+        Assert.Equal({"D010橋梁|0001|1|20240001|日本橋"}, Rows(dir, "施設情報.mdb", "K002", "ＤＢ項目名 IN ('路線','現旧区分Ｃ','整理番号１','名称')").Where(Function(r) r.StartsWith("D010")))
+    End Sub
 End Class
