@@ -249,7 +249,8 @@ Partial Module Module6
                 ' Closes without saving, so the ledger files are never changed.
                 objWorkbook.Close(False)
                 Call ReleaseCOMObject(objWorkbook)
-                If j1 > intSaiSu Then
+                ' A skipped file keeps no name, so each name stays beside the row read from it.
+                If j1 > intSaiSu And str_Renamed = "" Then
                     ReDim Preserve wTemp(j1 - intSaiSu - 1)
                     wTemp(j1 - intSaiSu - 1) = gstrDaichoFileName(j1)
                 End If

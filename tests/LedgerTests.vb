@@ -302,8 +302,8 @@ Public Class LedgerTests
 
     ''' <summary>
     ''' The bridge ledgers of the folder listed by 道路台帳読込, the prompts answered with answer: each
-    ''' row as 整理番号|整理番号１, or "closed" when the list did not open. The list is complete once its
-    ''' columns from 9 on are hidden; until then it is read on a later tick.
+    ''' row as 整理番号|整理番号１|the file it reads, or "closed" when the list did not open. The list
+    ''' is complete once its columns from 9 on are hidden; until then it is read on a later tick.
     ''' </summary>
     Private Shared Function Listed(ByVal answer As DialogResult) As String
         Dim rows As String = "closed"
@@ -314,7 +314,7 @@ Public Class LedgerTests
                        Ui.Handlers("frmDaichouIn") = list
                        Return
                    End If
-                   rows = String.Join(" ", Enumerable.Range(0, d.DataGridView1.RowCount).Select(Function(r) d.DataGridView1.Item(2, r).Value & "|" & d.DataGridView1.Item(9, r).Value))
+                   rows = String.Join(" ", Enumerable.Range(0, d.DataGridView1.RowCount).Select(Function(r) d.DataGridView1.Item(2, r).Value & "|" & d.DataGridView1.Item(9, r).Value & "|" & gstrDaichoFileName(r)))
                    f.Close()
                End Sub
         Ui.Answer = answer
@@ -343,8 +343,8 @@ Public Class LedgerTests
             book.Write(s)
         End Using
 
-        Assert.Equal("20240001|20240001 20240003|20240003", Listed(DialogResult.Yes))
-        Assert.Equal("20240001|20240001", Listed(DialogResult.No))
+        Assert.Equal("20240001|20240001|D010橋梁20240001.XLS 20240003|20240003|D010橋梁20240003.XLS", Listed(DialogResult.Yes))
+        Assert.Equal("20240001|20240001|D010橋梁20240001.XLS", Listed(DialogResult.No))
         Assert.Equal("closed", Listed(DialogResult.Cancel))
     End Sub
 
