@@ -183,6 +183,8 @@ Public Class ReportTests
         Bridge(dir & "\既存データ履歴.mdb", "K001", 1, 2, 2, 1, 1)
         TestApp.Sql(dir & "\既存データ履歴.mdb", "UPDATE D010橋梁 SET 橋長 = 38, 距離自 = NULL, 名称 = '第１橋'")
         TestApp.Sql(dir & "\既存データ履歴.mdb", "UPDATE D015橋梁上部工 SET 径間数 = 2")
+        ' The span's code item named otherwise than its column.
+        TestApp.Sql(dir & "\83_ﾊﾟﾗﾒｰﾀ_施設情報業者.mdb", "UPDATE komoku SET 入力時項目名 = '径間工事区分（コード）' WHERE ＤＢ表名 = 'D017橋梁径間' AND ＤＢ項目名 = '工事区分Ｃ'")
         Dim top As frmTop = Start(dir)
         Dim main As frmMain = MyProject.Forms.frmMain
         main.DataGridView1.Item(0, 0).Value = True
@@ -195,6 +197,7 @@ Public Class ReportTests
         Assert.Equal("A14=10 B14=幅員 C14=20.25 D14=m", Line(wb, "詳細表 (2)", 14))
         Assert.Equal("A8=4 B8=径間数 * C8=1 D8=径間", Line(wb, "詳細表 (3)", 8))
         Assert.Equal("A7=3 B7=支間長 C7=20.5 D7=m", Line(wb, "詳細表 (4)", 7))
+        Assert.Equal("A8=4 B8=径間工事区分 C8=1  新設", Line(wb, "詳細表 (4)", 8))
         main.Close()
         top.Dispose()
     End Sub
@@ -218,25 +221,6 @@ Public Class ReportTests
         Assert.Equal("A6=橋梁上部工 B6=B-1 C6=上部工1 E6=○ G6=10 H6=現道", Line(wb, "一覧表 (2)", 6))
         Assert.Equal("A7=橋梁径間 B7=B-1 D7=○ G7=10 H7=現道", Line(wb, "一覧表 (2)", 7))
         Assert.Equal("A8=橋梁上部工 B8=B-1 C8=上部工2 E8=○ G8=10 H8=現道", Line(wb, "一覧表 (2)", 8))
-        main.Close()
-        top.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub DetailLabelsAGrandchildCodeItemByItsInputName()
-        Dim dir As String = TestApp.Init()
-        Koji(dir, "K001", "国道1号橋梁補修工事")
-        Bridge(dir & "\施設情報.mdb", "K001", 1, 1, 2, 1, 1)
-        ' The span's code item named otherwise than its column.
-        TestApp.Sql(dir & "\83_ﾊﾟﾗﾒｰﾀ_施設情報業者.mdb", "UPDATE komoku SET 入力時項目名 = '径間工事区分（コード）' WHERE ＤＢ表名 = 'D017橋梁径間' AND ＤＢ項目名 = '工事区分Ｃ'")
-        Dim top As frmTop = Start(dir)
-        Dim main As frmMain = MyProject.Forms.frmMain
-        main.DataGridView1.Item(0, 0).Value = True
-        Print2(top, False, False, True)
-
-        Dim wb As NPOI.SS.UserModel.IWorkbook = Preview()
-        Assert.Equal("A7=3 B7=支間長 C7=20.5 D7=m", Line(wb, "詳細表 (4)", 7))
-        Assert.Equal("A8=4 B8=径間工事区分 C8=1  新設", Line(wb, "詳細表 (4)", 8))
         main.Close()
         top.Dispose()
     End Sub
